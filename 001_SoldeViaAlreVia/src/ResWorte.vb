@@ -13,7 +13,7 @@ Friend Class classHTReservierteWorte
             ' An instance is created only to run its constructor, which assigns the shared
             ' table; the instance itself is discarded.
             If _Hashtable Is Nothing Then
-                Dim objResWorte As New SoldeVia.AlreVia.classHTReservierteWorte()
+                Dim objResWorte As New Global.SoldeVia.AlreVia.classHTReservierteWorte()
             End If
             Return _Hashtable
         End Get
@@ -117,7 +117,7 @@ Friend Class classHTGlobaleVariablen
     Public Shared ReadOnly Property Hashtable() As Hashtable
         Get
             If _Hashtable Is Nothing Then
-                Dim objResWorte As New SoldeVia.AlreVia.classHTGlobaleVariablen()
+                Dim objResWorte As New Global.SoldeVia.AlreVia.classHTGlobaleVariablen()
             End If
             Return _Hashtable
         End Get
@@ -168,7 +168,7 @@ Friend Class classHTReservierteWorteTiCo
     Public Shared ReadOnly Property Hashtable() As Hashtable
         Get
             If _Hashtable Is Nothing Then
-                Dim objResWorte As New SoldeVia.AlreVia.classHTReservierteWorteTiCo()
+                Dim objResWorte As New Global.SoldeVia.AlreVia.classHTReservierteWorteTiCo()
             End If
             Return _Hashtable
         End Get
@@ -260,7 +260,7 @@ Friend Class classHTGlobaleVariablenTiCo
     Public Shared ReadOnly Property Hashtable() As Hashtable
         Get
             If _Hashtable Is Nothing Then
-                Dim objResWorte As New SoldeVia.AlreVia.classHTGlobaleVariablenTiCo()
+                Dim objResWorte As New Global.SoldeVia.AlreVia.classHTGlobaleVariablenTiCo()
             End If
             Return _Hashtable
         End Get
@@ -305,7 +305,7 @@ Friend Class classHTCompilerDirektiven
     Public Shared ReadOnly Property Hashtable() As Hashtable
         Get
             If _Hashtable Is Nothing Then
-                Dim objResWorte As New SoldeVia.AlreVia.classHTCompilerDirektiven()
+                Dim objResWorte As New Global.SoldeVia.AlreVia.classHTCompilerDirektiven()
             End If
             Return _Hashtable
         End Get

@@ -5,6 +5,7 @@ Imports Microsoft.Win32
 ''' and ignores its return value. It then calls CheckForErrors, which throws AdwinException with the
 ''' driver's text when an error code is pending.
 ''' </summary>
+Namespace Adwin
 <CLSCompliant(True)> _
 Public Class AdwinClass
 
@@ -151,6 +152,11 @@ Public Class AdwinClass
         USB = 1
         TcpIp = 2
         USBNotReady = 11
+        ConnectionType_Unbekannt = Unknown
+        Link_Kartenlink_Carte_PC = Port
+        USB_Cp210x = USB
+        Ethernet_Tcp = TcpIp
+        USB_NoCheck = USBNotReady
     End Enum
 
     ''' <summary>
@@ -685,3 +691,4 @@ Public Class AdwinClass
     End Function
 
 End Class
+End Namespace

@@ -250,6 +250,7 @@ Partial Public Class DeviceNoBox
 
         ' Cached so an unknown value can be undone and the previous selection kept.
         Dim cachedDeviceNo As Integer = CInt(MyBase.SelectedValue)
+        MyBase.SelectedIndex = -1  ' Mono keeps the old selection for an unknown value
 
         MyBase.SelectedValue = value
         Dim result As Integer = MyBase.SelectedIndex

@@ -562,7 +562,7 @@ Partial Public Class FHauptform
         If Me.ActiveMdiChild Is Nothing Then Exit Sub
         Dim SE As SyntaxEdit = DirectCast(Me.ActiveMdiChild, FEditorFenster).SyntaxEdit
 
-        Dim Parser As SoldeVia = DirectCast(Me.ActiveMdiChild, FEditorFenster).Parser
+        Dim Parser As SoldeVia.AlreVia.SoldeVia = DirectCast(Me.ActiveMdiChild, FEditorFenster).Parser
 
         Select Case Aktion
             Case eEditorActions.BookmarkToggle

@@ -743,5 +743,25 @@ Partial Public Class FHauptform
 
     End Sub
 
+    'Toolfenster anlegen und mit dem Hauptfenster und dem ADwin-Timer verbinden.
+    ' Angedockt werden sie danach von LoadLayoutFromRegistry oder RestoreDefaultLayout.
+    Private Sub Toolboxfenster_erzeugen()
+        AddHandler FProject.ProjectContextClick, AddressOf FProjectContextClick
+        AddHandler FPar.Parameter_setzen, AddressOf Parameter_setzen
+        AddHandler FPar.eventScan, AddressOf Parameter_Scannen
+        FPar.StatusLabel = ToolStripStatusLabel
+        AddHandler clADwinTimer.Neue_Daten, AddressOf FPar.Neue_Daten
+        AddHandler clADwinTimer.Neue_Daten, AddressOf FProcess.Neue_ADwin_Daten
+        AddHandler clADwinTimer.Neue_Daten, AddressOf FRegister.Neue_Daten
+        AddHandler clADwinTimer.Timer_hat_sich_abgeschaltet, AddressOf FPar.Timer_hat_sich_abgeschaltet
+        AddHandler clADwinTimer.Timer_hat_sich_abgeschaltet, AddressOf FProcess.Timer_hat_sich_abgeschaltet
+        AddHandler clADwinTimer.Timer_hat_sich_abgeschaltet, AddressOf FRegister.Timer_hat_sich_abgeschaltet
+        For Each Prozess As UCProcess In FProcess.UCProcesses
+            AddHandler Prozess.StartPressed, AddressOf StartADwinProcess
+            AddHandler Prozess.StopPressed, AddressOf StopADwinProcess
+            AddHandler Prozess.SetProcessDelay, AddressOf SetADwinProcessDelay
+        Next
+    End Sub
+
 
 End Class

@@ -8,7 +8,7 @@ Partial Public Class FHauptform
     Inherits System.Windows.Forms.Form
 
     Dim ParFParScan As New ClassParFParScan
-    Dim clADwinTimer As New ClassADwinTimer(Me)
+    Friend clADwinTimer As New ClassADwinTimer(Me)
     Dim frmLizenz As New FLizenz
     ''' <summary>
     ''' Starting folder for file dialogs until a path is used.
@@ -18,8 +18,8 @@ Partial Public Class FHauptform
     ''' Field initializers run before InitializeComponent in New, so these hold the form's default
     ''' location and size, not the designer values.
     ''' </summary>
-    Dim LastLocation As Point = Me.Location
-    Dim LastSize As Size = Me.Size
+    Friend LastLocation As Point = Me.Location
+    Friend LastSize As Size = Me.Size
 
 
     Private Sub FHauptform_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
@@ -551,26 +551,26 @@ Partial Public Class FHauptform
         Dim x As SoldeVia.AlreVia.classSystemStruktur.eSystem
         Select Case FCompilerOptions.intProcessor
             Case 2
-                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.Pro
+                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.T2
             Case 4
-                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.ProPlus
+                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.T4
             Case 5
-                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.GoldI
+                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.T5
             Case 8
-                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.Gold3Modules
+                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.T8
             Case 9
-                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.GoldMMAC
+                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.T9
             Case 10
-                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.GoldMAC
+                x = SoldeVia.AlreVia.classSystemStruktur.eSystem.T10
             Case 11
                 Select Case FCompilerOptions.ADwinSystem
                     Case FCompilerOptions.eADwinSystem.GoldII
-                        x = SoldeVia.AlreVia.classSystemStruktur.eSystem.GoldII
+                        x = SoldeVia.AlreVia.classSystemStruktur.eSystem.Gold_T11
                     Case Else
-                        x = SoldeVia.AlreVia.classSystemStruktur.eSystem.ProII
+                        x = SoldeVia.AlreVia.classSystemStruktur.eSystem.Pro_T11
                 End Select
         End Select
-        SoldeVia.AlreVia.SoldeVia.ADwinSystem(SoldeVia.AlreVia.SoldeVia.eAdwinSystem.Editor, SoldeVia.AlreVia.classSystemStruktur.eSystem.TiCo)
+        SoldeVia.AlreVia.SoldeVia.AlreViaSystem(SoldeVia.AlreVia.SoldeVia.eAlreviaSystem.TiCo, SoldeVia.AlreVia.classSystemStruktur.eSystem.TiCo)
     End Sub
 
     Public Sub New()

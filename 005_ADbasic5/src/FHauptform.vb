@@ -47,7 +47,7 @@ Partial Public Class FHauptform
 
     Private _PrintEditFenster As FEditorFenster
 
-    Public ADbasicSearch As ADbasicSearchDialog
+    Public ADbasicSearch As New ADbasicSearchDialog
 
     ''' <summary>
     ''' These fields are not declared WithEvents, so a Handles clause cannot refer to events of

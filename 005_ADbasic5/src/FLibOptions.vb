@@ -53,7 +53,7 @@ Public Class FLibOptions
     End Sub
 
     Private Sub FLibOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
-        FHauptform.FensterHilfe_Aufrufen(AP.ADbasicHelp.CoLibOptopnen)
+        FHauptform.FensterHilfe_Aufrufen(131178)
     End Sub
 
 

@@ -9,6 +9,9 @@ Public Class FPar
         PAR
         FPAR
     End Enum
+    Public Enum eDateiTypXB
+        NICHT_EINGEBUNDEN = 0 : IN_DIESEM_FILE = 1 : IN_ANDEREM_FILE = 2 : IN_DIESEM_UND_ANDEREM_FILE = 3
+    End Enum
 
     Public Event Parameter_setzen(ByVal Wert As Object, ByVal index As Int16, ByVal typ As eParameterTyp)
     Public Event eventScan()

@@ -152,7 +152,7 @@ Public Class FProcessOptions
 #End Region
 
 #Region "Eventhandlers"
-    Private Sub TBInitialDelay_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub TBInitialDelay_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles TBInitialDelay.Validating
         Dim intValue As Integer
         Try
             intValue = Integer.Parse(TBInitialDelay.Text)

@@ -125,7 +125,7 @@ Public Class FShowDeclarations
             MyHeader.Width = Math.Max(MyHeader.Width, BreiteHead)
         Next
     End Sub
-    Public Sub TreeFuellen(ByVal Parser As SoldeVia)
+    Public Sub TreeFuellen(ByVal Parser As SoldeVia.AlreVia.SoldeVia)
         For Each MItem As ClassStruktur In Parser.IncludeStrukturListe
             Dim dateiname As String = System.IO.Path.GetFileName(MItem.Filename)
             ' An empty file name is listed under "System".

@@ -1,0 +1,81 @@
+' Stand-in for the editor component: code-completion types (the project only builds on them).
+Namespace QWhale.Syntax
+
+    Public Interface IListMember
+    End Interface
+
+    Public Interface ICodeCompletionRepository
+    End Interface
+
+    Public Class ParameterMember
+        Public Property Text As String = ""
+    End Class
+
+    Public Class ListMember
+        Implements IListMember
+
+        Public Property Name As String = ""
+        Public Property Description As String = ""
+        Public Property DisplayText As String = ""
+        Public Property Qualifier As String = ""
+        Public Property ImageIndex As Integer = -1
+        Public Property Parameters As ParameterMember()
+        Public Property CurrentParamIndex As Integer
+
+        ''' <summary>The parameter list in brackets, then the qualifier.</summary>
+        Public Overridable Function GetParamText(ByVal useFormatting As Boolean) As String
+            Dim texts As New List(Of String)
+            If Parameters IsNot Nothing Then
+                For Each p As ParameterMember In Parameters
+                    texts.Add(p.Text)
+                Next
+            End If
+            Return "(" & String.Join(", ", texts) & ") " & Qualifier
+        End Function
+    End Class
+
+    ''' <summary>A list of members; AddMember creates each one through CreateListMember.</summary>
+    Public Class ListMembers
+        Private ReadOnly members As New List(Of IListMember)
+
+        Public Overridable Function CreateListMember() As IListMember
+            Return New ListMember()
+        End Function
+
+        Public Function AddMember() As IListMember
+            Dim member As IListMember = CreateListMember()
+            members.Add(member)
+            Return member
+        End Function
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return members.Count
+            End Get
+        End Property
+    End Class
+
+    Public Class ParameterInfo
+        Inherits ListMembers
+    End Class
+
+End Namespace
+
+Namespace QWhale.Syntax.AbstractSyntaxTree
+    Public Class SyntaxTree
+    End Class
+End Namespace
+
+Namespace QWhale.Syntax.Parsers
+    Public Class ReflectionRepository
+        Implements QWhale.Syntax.ICodeCompletionRepository
+
+        Public ReadOnly Property CaseSensitive As Boolean
+        Public ReadOnly Property SyntaxTree As QWhale.Syntax.AbstractSyntaxTree.SyntaxTree
+
+        Public Sub New(ByVal caseSensitive As Boolean, ByVal tree As QWhale.Syntax.AbstractSyntaxTree.SyntaxTree)
+            Me.CaseSensitive = caseSensitive
+            SyntaxTree = tree
+        End Sub
+    End Class
+End Namespace

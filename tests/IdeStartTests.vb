@@ -1,0 +1,146 @@
+' The IDE (005) started as its users start it: the main form from the program's own start path (My.Forms, as
+' My.MyApplication's OnCreateMainForm makes it), and the mends its start and its jobs rest on.
+Public Class IdeStartTests
+
+    ''' <summary>The modal dialogs the start showed, closed as a user closes them (Cancel).</summary>
+    Private Shared ReadOnly Dialoge As New List(Of String)
+
+    ''' <summary>The main form as the program makes it, shown once: Load and Shown run, its modal dialogs are cancelled.</summary>
+    Private Shared Function Hauptform() As Global.ADbasic5.FHauptform
+        Dim F As Global.ADbasic5.FHauptform = Global.ADbasic5.My.MyProject.Forms.FHauptform
+        If Not F.Visible Then
+            Dim T As New Timer With {.Interval = 300}
+            AddHandler T.Tick, Sub()
+                                   For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                       Dialoge.Add(D.GetType().Name) : D.Close()
+                                   Next
+                               End Sub
+            T.Start()
+            F.Show()
+            T.Stop()
+        End If
+        Return F
+    End Function
+
+    ''' <summary>The objects whose methods are joined to an event of Quelle (its VB backing field NameEvent).</summary>
+    Private Shared Function Ziele(ByVal Quelle As Object, ByVal Name As String) As List(Of Object)
+        Dim Feld = Quelle.GetType().GetField(Name & "Event", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Dim D As [Delegate] = CType(Feld.GetValue(Quelle), [Delegate])
+        Dim Liste As New List(Of Object)
+        If D IsNot Nothing Then
+            For Each T In D.GetInvocationList() : Liste.Add(T.Target) : Next
+        End If
+        Return Liste
+    End Function
+
+    <Fact>
+    Public Sub StartShowsMdiWindowWithDockedAndJoinedToolWindows()
+        Dim F = Hauptform()
+        Dim MF = Global.ADbasic5.My.MyProject.Forms
+        Assert.True(F.IsMdiContainer)
+        Assert.StartsWith("TiCoBasic", F.Text)
+        ' demo mode: the licence dialog came up and was closed; an empty editor is open
+        Assert.Contains("FLizenz", Dialoge)
+        Assert.Equal("TiCoBasic1", CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster).DateiInfo.Dateiname)
+        ' the four tool windows sit in the dock manager's panes
+        For Each T As Global.ADbasic5.FrmMuster In New Global.ADbasic5.FrmMuster() {MF.FProject, MF.FPar, MF.FProcess, MF.FRegister}
+            Assert.True(F.classUcDockManager.Contains(T.PanMain), T.Name)
+        Next
+        ' joined: project context menu, parameter setting and scan, status label, the poller, the process rows
+        Assert.Contains(F, Ziele(MF.FProject, "ProjectContextClick"))
+        Assert.Contains(F, Ziele(MF.FPar, "Parameter_setzen"))
+        Assert.Contains(F, Ziele(MF.FPar, "eventScan"))
+        Assert.Same(F.ToolStripStatusLabel, MF.FPar.StatusLabel)
+        For Each Ziel As Object In New Object() {F, MF.FPar, MF.FProcess, MF.FRegister}
+            Assert.Contains(Ziel, Ziele(F.clADwinTimer, "Neue_Daten"))
+            Assert.Contains(Ziel, Ziele(F.clADwinTimer, "Timer_hat_sich_abgeschaltet"))
+        Next
+        Assert.Equal(4, MF.FProcess.UCProcesses.Count)
+        For Each Zeile In MF.FProcess.UCProcesses
+            Assert.Contains(F, Ziele(Zeile, "StartPressed"))
+            Assert.Contains(F, Ziele(Zeile, "StopPressed"))
+            Assert.Contains(F, Ziele(Zeile, "SetProcessDelay"))
+        Next
+        ' the editor's parser is set to the TiCo system, the search dialog exists
+        Assert.Equal(Global.SoldeVia.AlreVia.classSystemStruktur.eSystem.TiCo, Global.SoldeVia.AlreVia.classSystemStruktur.System)
+        Assert.NotNull(F.ADbasicSearch)
+    End Sub
+
+    <Fact>
+    Public Sub MainWindowLayoutMenusToolbarsAndKeys()
+        Dim F = Hauptform()
+        Assert.True(F.AllowDrop)
+        Assert.Same(F.MenuStrip, F.MainMenuStrip)
+        Assert.Same(F.Splitter, F.classUcDockManager.Splitter)
+        Assert.Equal(DockStyle.Left, F.classUcDockManager.Dock)
+        Assert.Equal(DockStyle.Bottom, F.OutputFenster.Dock)
+        Assert.Equal(DockStyle.Bottom, F.Splitter1.Dock)
+        Assert.Same(F, F.ToolStripDateien.Parent)
+        ' image lists as large as the indexes ClassAction and ClassADTools use
+        Assert.True(F.ILActions.Images.Count >= 44)
+        Assert.True(F.ILReiter.Images.Count >= 3)
+        Assert.True(F.ILADtools.Images.Count >= 13)
+        ' every item sits in its menu; the keys the actions display work
+        Assert.Same(F.FileMenu, F.NewToolStripMenuItem.OwnerItem)
+        Assert.Same(F.ContextMenuEditor, F.CommentBlockToolStripMenuItem.Owner)
+        Assert.Equal(Keys.Control Or Keys.N, F.NewToolStripMenuItem.ShortcutKeys)
+        Assert.Equal(Keys.F8, F.CompileToolStripMenuItem.ShortcutKeys)
+        Assert.Equal(Keys.Control Or Keys.F5, F.BootToolStripMenuItem.ShortcutKeys)
+        ' toolbar buttons show their image, the long caption is only the tooltip
+        For Each Strip As ToolStrip In New ToolStrip() {F.ToolStripStandard, F.ToolStripEditor}
+            For Each B In Strip.Items.OfType(Of ToolStripButton)()
+                Assert.Equal(ToolStripItemDisplayStyle.Image, B.DisplayStyle)
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub StartPathMakesMainFormAndSplash()
+        Dim App As New Global.ADbasic5.My.MyApplication()
+        Dim T = GetType(Microsoft.VisualBasic.ApplicationServices.WindowsFormsApplicationBase)
+        App.GetType().GetMethod("OnCreateMainForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(App, Nothing)
+        App.GetType().GetMethod("OnCreateSplashScreen", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(App, Nothing)
+        Assert.Same(Global.ADbasic5.My.MyProject.Forms.FHauptform, T.GetProperty("MainForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(App))
+        Assert.IsType(Of Global.ADbasic5.FSplash)(T.GetProperty("SplashScreen").GetValue(App))
+        Assert.Equal("TiCoBasic", Reflection.CustomAttributeExtensions.GetCustomAttribute(Of Reflection.AssemblyTitleAttribute)(GetType(Global.ADbasic5.FHauptform).Assembly).Title)
+    End Sub
+
+    <Fact>
+    Public Sub ResourcesReadBack()
+        Dim R As Type = GetType(Global.ADbasic5.FHauptform).Assembly.GetType("ADbasic5.My.Resources.Resources")
+        For Each Name In {"TiCo_16_32_48_256_Farben", "TiCoSplash", "TiCoBasic_AboutScreen", "error3232", "Run2", "Leer", "Play5", "Stop3", "FolderBrowser"}
+            Assert.NotNull(R.GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing))
+        Next
+        ' image-list streams with the number of images their designers name, each image drawn
+        For Each Eintrag In {Tuple.Create(GetType(Global.ADbasic5.FPar), "Iml", 2), Tuple.Create(GetType(Global.ADbasic5.FProject), "ImageListProjekt", 3),
+                             Tuple.Create(GetType(Global.ADbasic5.FShowDeclarations), "ImageList", 5), Tuple.Create(GetType(Global.ADbasic5.UCOutputFenster), "IL", 2),
+                             Tuple.Create(GetType(Global.ADbasic5.DeviceBox), "IL", 4), Tuple.Create(GetType(Global.ADbasic5.ClassUcDockManager), "Iml", 2)}
+            Dim IL As New ImageList()
+            IL.ImageStream = CType(New ComponentModel.ComponentResourceManager(Eintrag.Item1).GetObject(Eintrag.Item2 & ".ImageStream"), ImageListStreamer)
+            Assert.Equal(Eintrag.Item3, IL.Images.Count)
+            Assert.Equal(255, CType(IL.Images(0), Bitmap).GetPixel(8, 8).A)
+        Next
+        Assert.NotNull(New ComponentModel.ComponentResourceManager(GetType(Global.ADbasic5.FEditorFenster)).GetObject("$this.Icon"))
+        Assert.Contains("Event:", New ComponentModel.ComponentResourceManager(GetType(Global.ADbasic5.FSettings)).GetString("SyntaxEdit.Text"))
+        Assert.False(String.IsNullOrEmpty(New ComponentModel.ComponentResourceManager(GetType(Global.ADbasic5.FAboutBox)).GetString("TextBoxDescription.Text")))
+    End Sub
+
+    <Fact>
+    Public Sub ColorBoxTextIsAColourName()
+        Dim CB As New Global.ADbasic5.ColorBox()
+        CB.Text = Color.Blue.Name
+        Assert.Equal("Blue", CB.Text)
+        Assert.True(CB.SelectedIndex >= 0)
+        Assert.Equal(Color.Blue.ToArgb(), Color.FromName(CB.Text).ToArgb())
+    End Sub
+
+    <Fact>
+    Public Sub EventsourceAndUsageValuesMatchWhatIsStored()
+        ' ClassDateiInfo stores Timer, External, None, Master as 0 to 3; FCompiler's names map onto them
+        Assert.Equal(1, CInt(Global.ADbasic5.ClassDateiInfo.eEventsource.Fifo_Empty))
+        Assert.Equal(2, CInt(Global.ADbasic5.ClassDateiInfo.eEventsource.Fastlink))
+        Assert.Equal(3, CInt(Global.ADbasic5.ClassDateiInfo.eEventsource.manuell))
+        ' FPar ORs the usage of this and other files together
+        Assert.Equal(Global.ADbasic5.FPar.eDateiTypXB.IN_DIESEM_UND_ANDEREM_FILE, Global.ADbasic5.FPar.eDateiTypXB.IN_DIESEM_FILE Or Global.ADbasic5.FPar.eDateiTypXB.IN_ANDEREM_FILE)
+    End Sub
+End Class
