@@ -4,9 +4,10 @@ Public Class IdeStartTests
 
     ''' <summary>The modal dialogs the start showed, closed as a user closes them (Cancel).</summary>
     Private Shared ReadOnly Dialoge As New List(Of String)
+    Private Shared Starteditor As String
 
     ''' <summary>The main form as the program makes it, shown once: Load and Shown run, its modal dialogs are cancelled.</summary>
-    Private Shared Function Hauptform() As Global.ADbasic5.FHauptform
+    Friend Shared Function Hauptform() As Global.ADbasic5.FHauptform
         Dim F As Global.ADbasic5.FHauptform = Global.ADbasic5.My.MyProject.Forms.FHauptform
         If Not F.Visible Then
             Dim T As New Timer With {.Interval = 300}
@@ -18,6 +19,7 @@ Public Class IdeStartTests
             T.Start()
             F.Show()
             T.Stop()
+            Starteditor = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster).DateiInfo.Dateiname
         End If
         Return F
     End Function
@@ -41,7 +43,7 @@ Public Class IdeStartTests
         Assert.StartsWith("TiCoBasic", F.Text)
         ' demo mode: the licence dialog came up and was closed; an empty editor is open
         Assert.Contains("FLizenz", Dialoge)
-        Assert.Equal("TiCoBasic1", CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster).DateiInfo.Dateiname)
+        Assert.Equal("TiCoBasic1", Starteditor)
         ' the four tool windows sit in the dock manager's panes
         For Each T As Global.ADbasic5.FrmMuster In New Global.ADbasic5.FrmMuster() {MF.FProject, MF.FPar, MF.FProcess, MF.FRegister}
             Assert.True(F.classUcDockManager.Contains(T.PanMain), T.Name)

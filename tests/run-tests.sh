@@ -1,11 +1,13 @@
 #!/bin/bash
 # Runs the built tests (tests/bin/Debug/Tests.dll) with xunit.runner.console under Mono, on an X display
-# (xvfb-run where none is set). Mono may crash in a finalizer after the summary, so the summary decides.
+# (xvfb-run where none is set), for a new user. Mono may crash in a finalizer after the summary, so the summary decides.
 set -o pipefail
 if [ -z "$DISPLAY" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"; fi
 cd "$(dirname "$0")/bin/Debug" || exit 1
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 log=$(mktemp)
+# a new home: the tests start from an empty user registry (~/.mono/registry), as a new user does
+export HOME=$(mktemp -d)
 MONO_IOMAP=all timeout 1200 mono "$runner" Tests.dll -noshadow -noappdomain -parallel none "$@" > "$log" 2>&1
 grep -v "^  at \|^\[ERROR\]\|^Unhandled\|^System\.\|^   at " "$log" | sed '/=== TEST EXECUTION SUMMARY ===/q'
 summary=$(grep -E "^ +Tests +Total:" "$log" | tail -1)

@@ -2772,6 +2772,19 @@ Public Class SoldeVia
         End Function
     End Class
 
+    ''' <summary>
+    ''' The editor's quick info and parameter info: filled from this file's declarations at the
+    ''' line, then from the includes without a line, as SucheIdentifier searches them.
+    ''' </summary>
+    Public Overrides Sub CodeCompletion(ByVal e As CodeCompletionArgs)
+        Dim Zeile As Integer = e.Line
+        If e.ParameterInfo Then e.Provider = New AlreViaParameterInfo Else e.Provider = New AlreViaListMembers(Syntaxedit)
+        For Each pStruktur As ClassStruktur In IncludeStrukturListe
+            If e.ParameterInfo Then pStruktur.FillParameterInfo(e.Provider, e.Word, e.ParamIndex, Zeile) Else pStruktur.erzeugeListe(e.Provider, e.Word, Zeile)
+            Zeile = -1
+        Next
+    End Sub
+
     Public Class AlreViaListMembers
         Inherits QWhale.Syntax.ListMembers
 

@@ -1048,7 +1048,7 @@ Public Class ClassDateiInfo
         ' Example: Pfad "D:\Src" and Dateiname "a.bas" give "D:\Src\a.bas". With no path the
         ' bare name is returned.
         If Me.Pfad <> "" Then
-            Pfad = Me.Pfad + "\"
+            Pfad = Me.Pfad + Path.DirectorySeparatorChar
         End If
 
         Pfad += Dateiname

@@ -341,7 +341,8 @@ Public Class ClassRecentFiles
         m_BasisItem.DropDownItems.Clear()
 
         Dim Z As Integer = 1
-        For Each ValueName As String In MyRegKey.GetValueNames
+        ' File1 (the newest) first: the registry may list the values in any order.
+        For Each ValueName As String In MyRegKey.GetValueNames.OrderBy(Function(N) Val(N.Substring(4)))
             Dim Name As String = MyRegKey.GetValue(ValueName).ToString
             Dim temp As String = Name
             ' Ampersands are doubled so they show literally instead of marking an access key, e.g.
@@ -375,7 +376,7 @@ Public Class ClassRecentFiles
         MyRegKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(m_RegKey)
         If MyRegKey Is Nothing Then Return
 
-        For Each ValueName As String In MyRegKey.GetValueNames
+        For Each ValueName As String In MyRegKey.GetValueNames.OrderBy(Function(N) Val(N.Substring(4)))
             Dim Name As String = MyRegKey.GetValue(ValueName).ToString
             If Name.ToLower <> NewFile.ToLower Then Liste.Add(Name)
             MyRegKey.DeleteValue(ValueName)

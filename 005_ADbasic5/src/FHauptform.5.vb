@@ -355,7 +355,7 @@ Partial Public Class FHauptform
             For Each childform As FEditorFenster In Me.MdiChildren
                 ' A window that is already open, visible or hidden, is reused. Its structure is
                 ' added and its own includes are followed using the same shared lists.
-                If (childform.DateiInfo.Pfad & "\" & childform.DateiInfo.Dateiname).ToLower = DateiMitPfad.ToLower Then
+                If Path.Combine(childform.DateiInfo.Pfad, childform.DateiInfo.Dateiname).ToLower = DateiMitPfad.ToLower Then
                     Includeliste.Add(DateiMitPfad)
                     IncludeStrukturListe.Add(CType(childform.SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia).Struktur)
                     CType(childform.SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia).OpenIncludes(Includeliste, IncludeStrukturListe, Prozessor)
@@ -703,6 +703,7 @@ Partial Public Class FHauptform
         ' The actions must exist before anything that enables or runs them, such as
         ' Editor_Toolbar_einstellen on activation.
         Actions_anlegen()
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then Application.AddMessageFilter(New F1Hilfe())
         MenuStrip.Renderer = New cADwinRendererMenu()
         ContextMenuEditor.Renderer = New cADwinRendererMenu()
         ' ILReiter must hold at least three images, at indices 0, 1 and 2.

@@ -733,6 +733,8 @@ Partial Public Class FHauptform
     Private Sub ToolStripTextBoxProcessDelay_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles ToolStripTextBoxProcessDelay.Validating
         Dim EF As FEditorFenster
         Dim value As Integer
+        ' Mono's Close validates every control; only the box losing the focus is checked, as on Windows.
+        If Not ToolStripTextBoxProcessDelay.Focused Then Exit Sub
         EF = ActiveMdiChild
 
         ' Cancel keeps the focus in the box while the text is not a valid integer.

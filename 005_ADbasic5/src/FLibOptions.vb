@@ -22,6 +22,7 @@ Public Class FLibOptions
         ' A parse failure returns False and leaves Opt_Level unchanged.
         Try
             With DateiInfo
+                .Optimize = Me.RBOptimizeYes.Checked
                 If Me.RBOptimizeYes.Checked Then
                     .Opt_Level = Integer.Parse(CBOptimizeLevel.Text)
                 Else

@@ -230,8 +230,8 @@ Public Class FProject
         Try
             ' The flag stays set for the whole load. Finally resets it even on Exit Sub or an
             ' exception.
-            ClassAction.AusfuehrungVerweigern = True
             If Not PruefeGeandert() Then Exit Sub
+            ClassAction.AusfuehrungVerweigern = True
             Dim intAnzahl As Integer = 0
 
             Using reader As StreamReader = File.OpenText(strDateiname)
@@ -602,7 +602,7 @@ Public Class FProject
 
             Me.Dateiname = Dateiname
             Me.Pfad = Pfad
-            EditorFenster = Editorfenster
+            Me.EditorFenster = Editorfenster
             ' Subitem 0 holds the file name and subitem 1 the displayed path.
             LVI = New ListViewItem("")
 

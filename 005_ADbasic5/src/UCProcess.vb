@@ -5,10 +5,10 @@ Public Class UCProcess
     Public Event StopPressed(ByVal ProcessNo As Integer)
     Private intProzessnr As Integer
     ''' <summary>
-    ''' When True, Enter and Validating skip parsing and raise nothing; entering the delay box
+    ''' When True (so until the box is first entered), Validating skips parsing and raises nothing; entering the delay box
     ''' clears it again.
     ''' </summary>
-    Public Abbruch As Boolean
+    Public Abbruch As Boolean = True
 
     Public Property ProzessNr() As Integer
         Get

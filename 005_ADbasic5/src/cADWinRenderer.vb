@@ -80,7 +80,7 @@ Public Class cADwinRendererKopf
         ' Unchecked tabs draw gray, regular-weight text. Checked tabs keep the item's own color
         ' and font.
         If Not b.Checked Then
-            e.TextColor = Color.FromArgb(0, 100, 100, 100)
+            e.TextColor = Color.FromArgb(100, 100, 100)
             e.TextFont = New Font(e.TextFont, FontStyle.Regular)
         End If
         ' NoPrefix draws "&" literally instead of as a mnemonic underline.

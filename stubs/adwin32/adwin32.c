@@ -188,6 +188,17 @@ int Test_Version(short no)
     return r;
 }
 
+/* The hardware type of the T11 processor: 0 Pro, 1 Gold, from the setting ADWIN_SYSTEM ("Pro" or "Gold", default Pro). */
+int ADGetT11System(short no)
+{
+    pthread_mutex_lock(&lock);
+    device_t *d = find(no);
+    const char *s = getenv("ADWIN_SYSTEM");
+    int r = d && s && strcasecmp(s, "Gold") == 0 ? 1 : 0;
+    pthread_mutex_unlock(&lock);
+    return r;
+}
+
 int ADboot(const char *file, short no, int memsize, short msgbox)
 {
     (void)memsize; (void)msgbox;

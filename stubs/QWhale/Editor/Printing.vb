@@ -69,12 +69,62 @@ Namespace QWhale.Editor
             End Using
         End Function
 
+        ''' <summary>
+        ''' Shows the pages in the preview dialog. Without an installed printer there are no page
+        ''' settings to lay pages out on (Mono throws), so the pages are drawn here on A4 with the
+        ''' default margins and shown in the dialog instead of its preview control.
+        ''' </summary>
         Public Function ExecutePrintPreviewDialog() As DialogResult
-            PrintPreviewDialog.Document = PrintDocument
-            Return PrintPreviewDialog.ShowDialog()
+            If PrinterSettings.IsValid Then
+                PrintPreviewDialog.Document = PrintDocument
+                Return PrintPreviewDialog.ShowDialog()
+            End If
+            PrintPreviewDialog.Document = Nothing
+            Dim pages As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .BackColor = SystemColors.AppWorkspace}
+            For Each page As Bitmap In DrawPages()
+                pages.Controls.Add(New PictureBox With {.Image = page, .Size = page.Size, .Margin = New Padding(12)})
+            Next
+            PrintPreviewDialog.Controls.Add(pages)
+            pages.BringToFront()
+            Try
+                Return PrintPreviewDialog.ShowDialog()
+            Finally
+                PrintPreviewDialog.Controls.Remove(pages)
+                For Each box As PictureBox In pages.Controls
+                    box.Image.Dispose()
+                Next
+                pages.Dispose()
+            End Try
         End Function
 
+        ''' <summary>The pages drawn on A4 bitmaps (one pixel per hundredth of an inch) with the default margins.</summary>
+        Friend Function DrawPages() As List(Of Bitmap)
+            Dim pages As New List(Of Bitmap)
+            Dim paper As New Rectangle(0, 0, 827, 1169)
+            Dim m As New System.Drawing.Printing.Margins()
+            Dim bounds As New Rectangle(m.Left, m.Top, paper.Width - m.Left - m.Right, paper.Height - m.Top - m.Bottom)
+            OnBeginPrint(Me, Nothing)
+            Do
+                Dim page As New Bitmap(paper.Width, paper.Height)
+                page.SetResolution(100, 100)
+                Dim e As System.Drawing.Printing.PrintPageEventArgs
+                Using g As Graphics = Graphics.FromImage(page)
+                    g.Clear(Color.White)
+                    e = New System.Drawing.Printing.PrintPageEventArgs(g, bounds, paper, Nothing)
+                    OnPrintPage(Me, e)
+                End Using
+                pages.Add(page)
+                If Not e.HasMorePages Then Exit Do
+            Loop
+            Return pages
+        End Function
+
+        ''' <summary>Prints the document; without an installed printer it says so, as the page setup dialog does.</summary>
         Public Sub Print()
+            If Not PrinterSettings.IsValid Then
+                MessageBox.Show(New System.Drawing.Printing.InvalidPrinterException(PrinterSettings).Message, "Print", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
+            End If
             PrintDocument.Print()
         End Sub
 

@@ -10,6 +10,8 @@ Namespace QWhale.Editor
         Private mSearchScopeLast As Point
         Private mMatchStart As Point = New Point(-1, -1)
         Private mMatchEnd As Point = New Point(-1, -1)
+        Private mSearchStart As Point
+        Private mWrapped As Boolean
 
         ''' <summary>Options of the next search (set by the search dialog); a new search starts afresh.</summary>
         Public Property SearchOptions() As SearchOptions
@@ -75,26 +77,46 @@ Namespace QWhale.Editor
             Return Not Selection.Less(a, mSearchScopeFirst) AndAlso Not Selection.Less(mSearchScopeLast, b)
         End Function
 
-        ''' <summary>Searches from a point forward or backward (no wrap-around) and selects the match.</summary>
+        ''' <summary>
+        ''' Searches from a point forward or backward and selects the match. With ContinueSearch it
+        ''' goes on from the other end of the scope, until it comes back to where Find began: then
+        ''' it is False (the start is reached) and the next call begins the round again.
+        ''' </summary>
         Private Function SearchFrom(ByVal from As Point, ByVal up As Boolean) As Boolean
             If mSearchRegex Is Nothing Then Return False
+            Dim line As Integer
+            Dim m As System.Text.RegularExpressions.Match = NextMatch(from, up, line)
+            If m Is Nothing AndAlso Not mWrapped AndAlso (mSearchOptions And SearchOptions.ContinueSearch) <> 0 Then
+                mWrapped = True
+                m = NextMatch(If(up, mSearchScopeLast, mSearchScopeFirst), up, line)
+            End If
+            If m IsNot Nothing AndAlso mWrapped AndAlso Selection.Less(New Point(m.Index, line), mSearchStart) = up Then m = Nothing
+            If m Is Nothing Then
+                mWrapped = False
+                Return False
+            End If
+            Return SelectMatch(line, m, up)
+        End Function
+
+        ''' <summary>The first match in the scope after from (before it when up), or Nothing; line is its line.</summary>
+        Private Function NextMatch(ByVal from As Point, ByVal up As Boolean, ByRef line As Integer) As System.Text.RegularExpressions.Match
             Dim lastLine As Integer = Math.Min(mSearchScopeLast.Y, Lines.Count - 1)
             If Not up Then
-                For line As Integer = Math.Max(from.Y, mSearchScopeFirst.Y) To lastLine
+                For line = Math.Max(from.Y, mSearchScopeFirst.Y) To lastLine
                     For Each m As System.Text.RegularExpressions.Match In LineMatches(Lines(line))
-                        If (line > from.Y OrElse m.Index >= from.X) AndAlso InScope(line, m) Then Return SelectMatch(line, m, False)
+                        If (line > from.Y OrElse m.Index >= from.X) AndAlso InScope(line, m) Then Return m
                     Next
                 Next
             Else
-                For line As Integer = Math.Min(from.Y, lastLine) To Math.Max(0, mSearchScopeFirst.Y) Step -1
+                For line = Math.Min(from.Y, lastLine) To Math.Max(0, mSearchScopeFirst.Y) Step -1
                     Dim matches As List(Of System.Text.RegularExpressions.Match) = LineMatches(Lines(line))
                     For i As Integer = matches.Count - 1 To 0 Step -1
                         Dim m As System.Text.RegularExpressions.Match = matches(i)
-                        If (line < from.Y OrElse m.Index < from.X) AndAlso InScope(line, m) Then Return SelectMatch(line, m, True)
+                        If (line < from.Y OrElse m.Index < from.X) AndAlso InScope(line, m) Then Return m
                     Next
                 Next
             End If
-            Return False
+            Return Nothing
         End Function
 
         Private Function SelectMatch(ByVal line As Integer, ByVal m As System.Text.RegularExpressions.Match, ByVal up As Boolean) As Boolean
@@ -117,6 +139,8 @@ Namespace QWhale.Editor
             Else
                 from = If(up, mSelection.First, mSelection.Last)
             End If
+            mSearchStart = from
+            mWrapped = False
             Return SearchFrom(from, up)
         End Function
 

@@ -228,7 +228,7 @@ Namespace QWhale.Editor
                     If t <> s Then Source.ReplaceText(New Point(0, i), New Point(s.Length, i), t)
                 Next
             Finally
-                Source.EndGroup()
+                Source.EndGroup(True)
             End Try
             SelectLines(firstLine, lastLine)
         End Sub
@@ -252,7 +252,7 @@ Namespace QWhale.Editor
                         End Function, False, True)
         End Sub
 
-        ''' <summary>Reparses, then (when the lexer has SmartIndent) re-indents every line by the lexer's indent level.</summary>
+        ''' <summary>Reparses, then (when the lexer has SmartIndent) re-indents every line by the lexer's indent level; right after a ChangeBlock both are one undo step.</summary>
         Public Sub SmartFormatDocument()
             mOwner.SmartFormat()
         End Sub

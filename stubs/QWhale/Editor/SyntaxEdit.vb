@@ -44,6 +44,10 @@ Namespace QWhale.Editor
         Private mMouseSelecting As Boolean
         Private mUpdatingScroll As Boolean
         Private mReadOnly As Boolean
+        Private ReadOnly mTip As New ToolTip()
+        Friend mTipText As String = ""
+        Private mChordK As Boolean
+        Friend mSnippetMenu As ContextMenuStrip
 
         Public Event ModifiedChanged As EventHandler
         Public Event SourceStateChanged As EventHandler(Of NotifyEventArgs)
@@ -149,6 +153,7 @@ Namespace QWhale.Editor
                     RemoveHandler mLexer.OutlinesReady, AddressOf OnOutlinesReady
                 End If
                 mLexer = value
+                mSource.Lexer = value
                 If mLexer IsNot Nothing Then
                     mLexer.Strings = mSource.Lines
                     AddHandler mLexer.Notified, AddressOf OnLexerNotified
@@ -311,7 +316,7 @@ Namespace QWhale.Editor
                 Return
             End If
             Dim caret As Point = mSource.Position
-            mSource.BeginGroup()
+            mSource.BeginGroup(True)
             Try
                 For i As Integer = 0 To mSource.Lines.Count - 1
                     Dim s As String = mSource.Lines(i)
@@ -604,6 +609,38 @@ Namespace QWhale.Editor
             Return MyBase.IsInputKey(keyData)
         End Function
 
+        ''' <summary>Typed characters belong to the editor, never to mnemonics of the form's menus and tool bars.</summary>
+        Protected Overrides Function IsInputChar(ByVal charCode As Char) As Boolean
+            Return True
+        End Function
+
+        ''' <summary>
+        ''' Ctrl+K X opens the code snippets. The shortcut keys of the editor's context menu are
+        ''' offered to its items, as Mono leaves them unprocessed for a control's menu.
+        ''' </summary>
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If mChordK Then
+                mChordK = False
+                If (keyData And Keys.KeyCode) = Keys.X Then
+                    CodeSnippets()
+                    Return True
+                End If
+            ElseIf keyData = (Keys.Control Or Keys.K) Then
+                mChordK = True
+                Return True
+            End If
+            If ContextMenuStrip IsNot Nothing Then
+                For Each item As ToolStripItem In ContextMenuStrip.Items
+                    Dim mi As ToolStripMenuItem = TryCast(item, ToolStripMenuItem)
+                    If mi IsNot Nothing AndAlso mi.Enabled AndAlso mi.ShortcutKeys = keyData AndAlso keyData <> Keys.None Then
+                        mi.PerformClick()
+                        Return True
+                    End If
+                Next
+            End If
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+
         Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
             MyBase.OnKeyDown(e)
             If e.Handled Then Return
@@ -722,6 +759,14 @@ Namespace QWhale.Editor
             End If
             mDesiredCol = -1
             e.Handled = True
+            ' The parser's completion characters open parameter info, its stop characters close it.
+            If mLexer IsNot Nothing AndAlso (mLexer.Options And QWhale.Syntax.SyntaxOptions.CodeCompletion) <> 0 Then
+                If Array.IndexOf(mLexer.CodeCompletionChars, e.KeyChar) >= 0 Then
+                    ShowTip(TypedParameterTip())
+                ElseIf Array.IndexOf(mLexer.CodeCompletionStopChars, e.KeyChar) >= 0 Then
+                    ShowTip("")
+                End If
+            End If
         End Sub
 
         Private Sub MoveCaret(ByVal p As Point, ByVal extend As Boolean)
@@ -859,6 +904,23 @@ Namespace QWhale.Editor
             ScrollRows(-Math.Sign(e.Delta) * 3)
         End Sub
 
+        ''' <summary>Dragged text may be dropped (copied if the source allows it, else moved); other data is left to the handlers.</summary>
+        Protected Overrides Sub OnDragOver(ByVal e As DragEventArgs)
+            MyBase.OnDragOver(e)
+            If mReadOnly OrElse Not e.Data.GetDataPresent(GetType(String)) Then Return
+            e.Effect = If((e.AllowedEffect And DragDropEffects.Copy) <> 0, DragDropEffects.Copy, e.AllowedEffect And DragDropEffects.Move)
+        End Sub
+
+        ''' <summary>Inserts dropped text at the text position under the mouse, as one undo step.</summary>
+        Protected Overrides Sub OnDragDrop(ByVal e As DragEventArgs)
+            MyBase.OnDragDrop(e)
+            If mReadOnly OrElse Not e.Data.GetDataPresent(GetType(String)) Then Return
+            Dim p As Point = PointToClient(New Point(e.X, e.Y))
+            Position = ClientToText(p.X, p.Y)
+            mSelection.InsertString(CStr(e.Data.GetData(GetType(String))))
+            If CanFocus Then Focus()
+        End Sub
+
 #End Region
 
 #Region "Focus and caret"
@@ -885,6 +947,7 @@ Namespace QWhale.Editor
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
             If disposing Then
                 mReparseTimer.Dispose()
+                mTip.Dispose()
                 mCaretTimer.Dispose()
                 For Each f As Font In mFonts.Values
                     f.Dispose()
@@ -903,11 +966,12 @@ Namespace QWhale.Editor
             RaiseEvent CustomDraw(Me, e)
         End Sub
 
-        ''' <summary>Splits a line into coloured chunks: the lexer's tokens, or one chunk of plain text.</summary>
+        ''' <summary>Splits a line into coloured chunks: the tokens of the source's lexer (of the editor that set it), or one chunk of plain text.</summary>
         Friend Function LexLine(ByVal line As Integer, ByVal s As String) As List(Of QWhale.Syntax.LexToken)
-            If mLexer IsNot Nothing Then
+            Dim lexer As QWhale.Syntax.SyntaxParser = If(mSource.Lexer, mLexer)
+            If lexer IsNot Nothing Then
                 Try
-                    Dim tokens As List(Of QWhale.Syntax.LexToken) = mLexer.LexLine(line, s)
+                    Dim tokens As List(Of QWhale.Syntax.LexToken) = lexer.LexLine(line, s)
                     If tokens IsNot Nothing Then Return tokens
                 Catch ex As Exception
                     Debug.WriteLine(ex.ToString())
@@ -920,10 +984,11 @@ Namespace QWhale.Editor
 
         ''' <summary>The lexer style with this index, or Nothing.</summary>
         Friend Function GetLexStyle(ByVal index As Integer) As QWhale.Syntax.LexStyle
-            If mLexer Is Nothing OrElse index < 0 Then Return Nothing
+            Dim lexer As QWhale.Syntax.SyntaxParser = If(mSource.Lexer, mLexer)
+            If lexer Is Nothing OrElse index < 0 Then Return Nothing
             Try
-                If index >= mLexer.Scheme.LexStyles.Count Then Return Nothing
-                Return mLexer.Scheme.LexStyles(index)
+                If index >= lexer.Scheme.LexStyles.Count Then Return Nothing
+                Return lexer.Scheme.LexStyles(index)
             Catch
                 Return Nothing
             End Try
@@ -1092,18 +1157,94 @@ Namespace QWhale.Editor
             End Using
         End Function
 
-        ''' <summary>Quick info tips are not offered by this editor; kept for the callers.</summary>
+        ''' <summary>Shows the declaration of the word at the caret: the parser's parameter info for a Sub or Function, else the declarations of that name.</summary>
         Public Sub QuickInfo()
+            Dim word As String = GetTextAtCursor()
+            Dim text As String = ParameterTip(word, -1)
+            If text = "" Then
+                Dim members As QWhale.Syntax.ListMembers = AskParser(word, -1, False)
+                Dim lines As New List(Of String)
+                For i As Integer = 0 To If(members Is Nothing, 0, members.Count) - 1
+                    Dim m As QWhale.Syntax.ListMember = TryCast(members(i), QWhale.Syntax.ListMember)
+                    If m IsNot Nothing AndAlso String.Equals(m.Name, word, StringComparison.OrdinalIgnoreCase) Then lines.Add(m.Description)
+                Next
+                text = String.Join(ControlChars.CrLf, lines)
+            End If
+            ShowTip(text)
         End Sub
 
-        ''' <summary>Offers the lexer's code snippets in a menu at the caret; the chosen one is inserted.</summary>
+        ''' <summary>The members the parser gives for word at the caret line; Nothing without a parser or word.</summary>
+        Private Function AskParser(ByVal word As String, ByVal paramIndex As Integer, ByVal parameterInfo As Boolean) As QWhale.Syntax.ListMembers
+            If mLexer Is Nothing OrElse String.IsNullOrEmpty(word) Then Return Nothing
+            Dim e As New QWhale.Syntax.CodeCompletionArgs With {.Word = word, .Line = Position.Y, .ParamIndex = paramIndex, .ParameterInfo = parameterInfo}
+            mLexer.CodeCompletion(e)
+            Return e.Provider
+        End Function
+
+        ''' <summary>
+        ''' The parser's parameter info for word, a line per declaration (tags of the current
+        ''' parameter dropped); with ShowParameterTip the current parameter follows on its own line.
+        ''' </summary>
+        Private Function ParameterTip(ByVal word As String, ByVal paramIndex As Integer) As String
+            Dim members As QWhale.Syntax.ListMembers = AskParser(word, paramIndex, True)
+            Dim lines As New List(Of String)
+            For i As Integer = 0 To If(members Is Nothing, 0, members.Count) - 1
+                Dim m As QWhale.Syntax.ListMember = TryCast(members(i), QWhale.Syntax.ListMember)
+                If m Is Nothing Then Continue For
+                lines.Add(m.DisplayText & m.GetParamText(True).Replace("<b>", "").Replace("</b>", ""))
+                If (CodeCompletionHint.CompletionFlags And CodeCompletionFlags.ShowParameterTip) <> 0 AndAlso m.Parameters IsNot Nothing AndAlso
+                   paramIndex >= 0 AndAlso paramIndex < m.Parameters.Length Then lines.Add(m.Parameters(paramIndex).Text)
+            Next
+            Return String.Join(ControlChars.CrLf, lines)
+        End Function
+
+        ''' <summary>Parameter info for the call the caret is in: the name before the open bracket, the parameter by the commas after it.</summary>
+        Private Function TypedParameterTip() As String
+            Dim p As Point = mSource.Position
+            Dim s As String = Lines(p.Y)
+            Dim depth As Integer = 0, commas As Integer = 0
+            For i As Integer = Math.Min(p.X, s.Length) - 1 To 0 Step -1
+                Select Case s.Chars(i)
+                    Case ")"c
+                        depth += 1
+                    Case ","c
+                        If depth = 0 Then commas += 1
+                    Case "("c
+                        If depth > 0 Then
+                            depth -= 1
+                        Else
+                            Dim j As Integer = s.Substring(0, i).TrimEnd().Length - 1
+                            Dim l, r As Integer
+                            If j >= 0 AndAlso Lines.GetWord(s, j, l, r) Then Return ParameterTip(s.Substring(l, r - l + 1), commas)
+                            Return ""
+                        End If
+                End Select
+            Next
+            Return ""
+        End Function
+
+        ''' <summary>Shows text as a tip below the caret ("" hides the tip).</summary>
+        Private Sub ShowTip(ByVal text As String)
+            mTipText = text
+            If text = "" Then
+                mTip.Hide(Me)
+            ElseIf Visible Then
+                Dim p As Point = TextToClient(mSource.Position)
+                mTip.Show(text, Me, p.X, p.Y + LineHeight, 8000)
+            End If
+        End Sub
+
+        ''' <summary>Offers the lexer's code snippets in a menu at the caret; the chosen one is inserted, its lines indented like the caret's line.</summary>
         Public Sub CodeSnippets()
             If mLexer Is Nothing OrElse mReadOnly Then Return
             Dim snippets = mLexer.CodeSnippets
             If snippets Is Nothing OrElse snippets.Items.Count = 0 Then Return
             Dim menu As New ContextMenuStrip()
+            mSnippetMenu = menu
+            Dim line As String = Lines(mSource.Position.Y)
+            Dim indent As String = line.Substring(0, line.Length - line.TrimStart(" "c, ControlChars.Tab).Length)
             For Each snippet In snippets.Items
-                Dim code As String = snippet.Code
+                Dim code As String = TextSource.SplitLines(snippet.Code).Aggregate(Function(a, b) a & ControlChars.CrLf & indent & b)
                 menu.Items.Add(snippet.Title, Nothing, Sub(s, e) mSelection.InsertString(code))
             Next
             Dim p As Point = TextToClient(mSource.Position)

@@ -4,6 +4,9 @@ Namespace QWhale.Editor
     Public Class TextSource
         Implements ITextSource
 
+        ''' <summary>The lexer of the editor that set it last: editors sharing this source colour the text with it (printing).</summary>
+        Friend Lexer As QWhale.Syntax.SyntaxParser
+
         ''' <summary>One edit: Text inserted at Start (IsInsert) or removed from Start.</summary>
         Private Class UndoRecord
             Public IsInsert As Boolean
@@ -28,6 +31,7 @@ Namespace QWhale.Editor
         Private mUndoing As Boolean
         Private mTyping As Boolean
         Private mSavedTop As UndoRecord
+        Private mBlockGroup As Integer
 
         ''' <summary>Raised with what changed (deferred while BeginUpdate is open).</summary>
         Friend Event Changed(ByVal state As NotifyState)
@@ -275,15 +279,20 @@ Namespace QWhale.Editor
 
 #Region "Undo"
 
-        ''' <summary>Edits until the matching EndGroup are undone as one step.</summary>
-        Friend Sub BeginGroup()
-            If mGroupDepth = 0 Then mGroup += 1
+        ''' <summary>
+        ''' Edits until the matching EndGroup are undone as one step; with afterBlock they join the
+        ''' step on top when that is a block change (EndGroup(True)) and nothing came after it.
+        ''' </summary>
+        Friend Sub BeginGroup(Optional ByVal afterBlock As Boolean = False)
+            Dim join As Boolean = afterBlock AndAlso mBlockGroup = mGroup AndAlso TopRecord() IsNot Nothing AndAlso TopRecord().Group = mGroup
+            If mGroupDepth = 0 AndAlso Not join Then mGroup += 1
             mGroupDepth += 1
             mTyping = False
         End Sub
 
-        Friend Sub EndGroup()
+        Friend Sub EndGroup(Optional ByVal isBlock As Boolean = False)
             If mGroupDepth > 0 Then mGroupDepth -= 1
+            If isBlock AndAlso mGroupDepth = 0 Then mBlockGroup = mGroup
         End Sub
 
         ''' <summary>Typed characters: consecutive ones are undone together.</summary>
@@ -355,6 +364,7 @@ Namespace QWhale.Editor
                 mUndoing = False
             End Try
             mTyping = False
+            mBlockGroup = 0
             Position = caret
             UpdateModified()
             RaiseChanged(NotifyState.UndoChanged Or NotifyState.TextChanged)

@@ -139,7 +139,7 @@ Namespace QWhale.Editor
 
     ''' <summary>Search settings kept between searches by the search dialog.</summary>
     Public Class SearchSettings
-        Public Property SearchOptions As SearchOptions = SearchOptions.None
+        Public Property SearchOptions As SearchOptions = SearchOptions.FindTextAtCursor
         Public Property ClearBookmarks As Boolean
         Public ReadOnly Property SearchList As IList = New ArrayList()
         Public ReadOnly Property ReplaceList As IList = New ArrayList()

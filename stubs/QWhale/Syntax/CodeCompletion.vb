@@ -1,4 +1,4 @@
-' Stand-in for the editor component: code-completion types (the project only builds on them).
+' Stand-in for the editor component: code-completion types (the member lists a parser fills for the editor's quick info and parameter info).
 Namespace QWhale.Syntax
 
     Public Interface IListMember
@@ -53,6 +53,26 @@ Namespace QWhale.Syntax
                 Return members.Count
             End Get
         End Property
+
+        Default Public ReadOnly Property Item(ByVal index As Integer) As IListMember
+            Get
+                Return members(index)
+            End Get
+        End Property
+    End Class
+
+    ''' <summary>
+    ''' A request of the editor to its parser: the members for Word at Line, either parameter info
+    ''' (ParamIndex is the current parameter, -1 none) or the declared names that Word begins.
+    ''' </summary>
+    Public Class CodeCompletionArgs
+        Inherits EventArgs
+        Public Property Word As String = ""
+        Public Property Line As Integer
+        Public Property ParamIndex As Integer = -1
+        Public Property ParameterInfo As Boolean
+        ''' <summary>Filled by the parser; Nothing when it has no members.</summary>
+        Public Property Provider As ListMembers
     End Class
 
     Public Class ParameterInfo

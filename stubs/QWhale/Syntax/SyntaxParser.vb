@@ -112,6 +112,10 @@ Namespace QWhale.Syntax
             lineIndex = 0
         End Sub
 
+        ''' <summary>Fills e.Provider with the members the editor asks for (quick info, parameter info); the base knows none.</summary>
+        Public Overridable Sub CodeCompletion(ByVal e As CodeCompletionArgs)
+        End Sub
+
         Public Overridable Function CreateRepository() As ICodeCompletionRepository
             Return New QWhale.Syntax.Parsers.ReflectionRepository(CaseSensitive, SyntaxTree)
         End Function
