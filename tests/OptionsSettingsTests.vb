@@ -111,4 +111,14 @@ Public Class OptionsSettingsTests
             Next
         End Try
     End Sub
+
+    <Fact>
+    Public Sub ParameterValuesAndProcessDelayBoxAreDrawn()
+        Dim F = IdeStartTests.Hauptform()
+        ' the empty delay box keeps its width, so text written into it later shows and a click reaches it
+        Assert.Equal(50, F.ToolStripTextBoxProcessDelay.Width)
+        ' a row of the Parameters grid is high enough for Mono to draw a whole line of its values
+        Dim G = Global.ADbasic5.My.MyProject.Forms.FPar.DgvParameter
+        Assert.True(G.Rows(1).Height >= G.DefaultCellStyle.Font.Height + 5)
+    End Sub
 End Class

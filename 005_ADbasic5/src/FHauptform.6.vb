@@ -45,6 +45,9 @@ Partial Public Class FHauptform
         cADtools = New ClassADTools(ToolsToolStripMenuItem, ToolStripADTools, ILADtools)
         FSettings.ADTools_einstellen(ToolStripADTools, ToolsToolStripMenuItem)
 
+        ' Compiler Pfade ermitteln (the licence dialog's help and key tool need them)
+        CompilerPfade_Lesen()
+
         If FLizenz.Demomode Then
             FLizenz.ShowDialog()
         End If
@@ -80,9 +83,6 @@ Partial Public Class FHauptform
 
 
         Icon = ProgrammIcon
-
-        ' Compiler Pfade ermitteln
-        CompilerPfade_Lesen()
 
         SearchToolStripMenuItem.Dispose()
         FehlerToolStripMenuItem.Dispose()

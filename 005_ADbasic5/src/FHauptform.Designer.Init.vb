@@ -340,6 +340,8 @@ Partial Class FHauptform
         Me.ToolStripButtonTimer.Image = CType(resources.GetObject("ToolStripButtonTimer.Image"), System.Drawing.Image)
         Me.ToolStripLabelProcessDelay.Text = " Process - delay:"
         Me.ToolStripTextBoxProcessDelay.Size = New System.Drawing.Size(50, 25)
+        'Mono misst das leere Feld mit Breite 0 und legt die Leiste danach nicht neu aus
+        Me.ToolStripTextBoxProcessDelay.TextBox.MinimumSize = New System.Drawing.Size(50, 0)
         Me.HelpToolStripButton.Image = CType(resources.GetObject("HelpToolStripButton.Image"), System.Drawing.Image)
         Me.HelpToolStripButton.Text = "Help"
         Me.TBParameter.Visible = False

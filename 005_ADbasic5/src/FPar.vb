@@ -213,6 +213,8 @@ Public Class FPar
     Private Sub Initialisierung()
         Dim i As Int32
 
+        ' Mono draws a cell's text only when a whole line fits in the row
+        DgvParameter.RowTemplate.Height = Math.Max(DgvParameter.RowTemplate.Height, DgvParameter.DefaultCellStyle.Font.Height + 5)
         'Anzahl der Datenreihen
         DgvParameter.RowCount = 80
         DgvParameter.Columns(1).ReadOnly = True
