@@ -131,6 +131,7 @@ Public Class DeviceTests
     <Fact>
     Public Sub StartAndStopFromBuildMenuAndProcessRow()
         Dim F = Initialisiert()
+        F.ActionFileNew.Execute() ' the active file: a new one, of process 1
         Assert.Equal(Global.ADbasic5.ClassTiCo.retTyp.OK, TiCo(F).LoadProcess_TiCo(TI1("Blink.bas", 1, 0, 2000, 40)))
         Dim Zeile = MF.FProcess.UCProcesses.First(Function(z) z.ProzessNr = 1)
         Assert.True(Warten(Function() Zeile.ToolStripLabel2.Text = "stopped"))
@@ -147,6 +148,7 @@ Public Class DeviceTests
     <Fact>
     Public Sub DelayFromToolbarAndProcessRowIsReadBack()
         Dim F = Initialisiert()
+        F.ActionFileNew.Execute() ' the active file: a new one, of process 1
         Assert.Equal(Global.ADbasic5.ClassTiCo.retTyp.OK, TiCo(F).LoadProcess_TiCo(TI1("Blink.bas", 1, 0, 2000, 40)))
         Dim Zeile = MF.FProcess.UCProcesses.First(Function(z) z.ProzessNr = 1)
         ' the toolbar box, Enter

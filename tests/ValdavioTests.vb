@@ -24,7 +24,7 @@ Public Class ValdavioTests
     <Fact>
     Public Sub BootLoadStartStop()
         Dim adwin As New AdwinClass()
-        adwin.DeviceNo = 2
+        adwin.DeviceNo = 1
         Assert.Equal("Device not booted.", Assert.Throws(Of AdwinException)(Sub() adwin.SetPar(1, 1)).Message)
         Assert.Throws(Of AdwinException)(Sub() adwin.Boot(IO.Path.Combine(DataDir, "Test.TB3")))
         adwin = BootedDevice(2)
@@ -86,11 +86,11 @@ Public Class ValdavioTests
             Try
                 box.UpdateDevices()
                 Assert.Equal(1, box.DeviceNo)
-                box.DeviceNo = 2
-                Assert.Equal(AdwinClass.ConnectionTypes.USB_Cp210x, box.ConnectionType)
+                box.DeviceNo = 336
+                Assert.Equal(AdwinClass.ConnectionTypes.Ethernet_Tcp, box.ConnectionType)
                 Assert.Throws(Of DeviceNumberUnknownException)(Sub() box.DeviceNo = 5)
-                Assert.Equal(2, box.DeviceNo)
-                Environment.SetEnvironmentVariable("ADWIN_DEVICES", "1:0,336:2")
+                Assert.Equal(336, box.DeviceNo)
+                Environment.SetEnvironmentVariable("ADWIN_DEVICES", "1:0,2:1")
                 Assert.Throws(Of DeviceNumberExpiredException)(Sub() box.UpdateDevices())
                 Assert.Equal(1, box.DeviceNo)
                 box.SelectedIndex = -1

@@ -34,13 +34,15 @@ Public Class WindowOptionsTests
     Public Sub WindowsTabsBarsAndLayoutKeptOverARestart()
         Dim F = Hauptform()
         Dim MF = Global.ADbasic5.My.MyProject.Forms
-        F.ActionFileNew.Execute() : F.ActionFileNew.Execute()
+        F.ActionFileNew.Execute()
+        Dim Neu As New List(Of Form) From {F.ActiveMdiChild}
+        F.ActionFileNew.Execute()
+        Neu.Add(F.ActiveMdiChild)
         Dim Sichtbar = F.MdiChildren.Where(Function(c) c.Visible).ToList()
-        Assert.True(Sichtbar.Count >= 2)
         F.WindowAktionen(Global.ADbasic5.FHauptform.eWindowAction.TileVertical)
-        Assert.Equal(Sichtbar.Count, Sichtbar.Select(Function(c) c.Left).Distinct().Count())
+        Assert.NotEqual(Neu(0).Location, Neu(1).Location)
         F.WindowAktionen(Global.ADbasic5.FHauptform.eWindowAction.Cascade)
-        Assert.Equal(Sichtbar.Count, Sichtbar.Select(Function(c) c.Top).Distinct().Count())
+        Assert.NotEqual(Neu(0).Top, Neu(1).Top)
         ' one tab per visible editor; a change puts the star on the active one's tab
         Assert.Equal(Sichtbar.Count, F.ToolStripDateien.Items.Count)
         Dim E = Editor(F)

@@ -1,6 +1,6 @@
 #!/bin/bash
 # Runs the built tests (tests/bin/Debug/Tests.dll) with xunit.runner.console under Mono, on an X display
-# (xvfb-run where none is set), for a new user. Mono may crash in a finalizer after the summary, so the summary decides.
+# (xvfb-run where none is set), for a new user. Mono may crash or hang in a finalizer after the summary, so the summary decides.
 set -o pipefail
 if [ -z "$DISPLAY" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" "$0" "$@"; fi
 cd "$(dirname "$0")/bin/Debug" || exit 1
@@ -8,7 +8,17 @@ runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tool
 log=$(mktemp)
 # a new home: the tests start from an empty user registry (~/.mono/registry), as a new user does
 export HOME=$(mktemp -d)
-MONO_IOMAP=all timeout 1200 mono "$runner" Tests.dll -noshadow -noappdomain -parallel none "$@" > "$log" 2>&1
+MONO_IOMAP=all mono "$runner" Tests.dll -noshadow -noappdomain -parallel none "$@" > "$log" 2>&1 &
+runner_pid=$!
+# Mono may also hang on its way out after the summary: the run ends a few seconds after the summary line
+# (or after 20 minutes).
+for second in $(seq 1200); do
+  kill -0 $runner_pid 2> /dev/null || break
+  if grep -qE "^ +Tests +Total:" "$log"; then sleep 5; break; fi
+  sleep 1
+done
+kill -9 $runner_pid 2> /dev/null
+wait $runner_pid 2> /dev/null
 grep -v "^  at \|^\[ERROR\]\|^Unhandled\|^System\.\|^   at " "$log" | sed '/=== TEST EXECUTION SUMMARY ===/q'
 summary=$(grep -E "^ +Tests +Total:" "$log" | tail -1)
 rm -f "$log"

@@ -347,6 +347,7 @@ Partial Public Class DeviceNoBox
       ' Binding is suspended while the list is cleared and refilled, so the bound ComboBox does
       ' not react to a half-built list.
       currencyManager.SuspendBinding()
+      MyBase.SelectedIndex = -1  ' Mono keeps a list position past the end of a shorter list
 
       Dim knownDeviceNumbers() As Integer = AdwinClass.GetKnownDeviceNumbers
 
