@@ -5,20 +5,10 @@ Public Class BuildJobTests
     ''' <summary>Runs Aktion while a timer closes the modal dialogs it shows, as a user closes them; returns their texts.</summary>
     Private Shared Function MitDialogen(ByVal Aktion As Action) As List(Of String)
         Dim Texte As New List(Of String)
-        Dim T As New Timer With {.Interval = 300}
-        AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Dim Feld = D.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   Texte.Add(If(Feld Is Nothing, D.GetType().Name, CStr(Feld.GetValue(D))))
-                                   D.Close()
-                               Next
-                           End Sub
-        T.Start()
-        Try
-            Aktion()
-        Finally
-            T.Stop()
-        End Try
+        IdeStartTests.MitDialogen(Aktion, Sub(D)
+                                              Texte.Add(If(IdeStartTests.Meldungstext(D), D.GetType().Name))
+                                              D.Close()
+                                          End Sub)
         Return Texte
     End Function
 

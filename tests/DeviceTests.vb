@@ -16,19 +16,9 @@ Public Class DeviceTests
 
     ''' <summary>Runs Aktion while a timer closes every modal dialog, keeping its text (a message box's text, else its caption).</summary>
     Private Shared Sub Mit_Dialogen(ByVal Aktion As Action)
-        Dim T As New Timer With {.Interval = 200}
-        AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Dim Feld = D.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                   Meldungen.Add(If(Feld IsNot Nothing, CStr(Feld.GetValue(D)), D.Text)) : D.Close()
-                               Next
-                           End Sub
-        T.Start()
-        Try
-            Aktion()
-        Finally
-            T.Stop()
-        End Try
+        IdeStartTests.MitDialogen(Aktion, Sub(D)
+                                              Meldungen.Add(If(IdeStartTests.Meldungstext(D), D.Text)) : D.Close()
+                                          End Sub)
     End Sub
 
     Private Shared Function Hauptform() As Global.ADbasic5.FHauptform

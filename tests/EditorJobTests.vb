@@ -8,21 +8,12 @@ Public Class EditorJobTests
 
     ''' <summary>Runs a job; each modal form it shows is handed to Antwort (which may fill it in), then closed as OK.</summary>
     Private Shared Sub Run(ByVal Job As Action, Optional ByVal Antwort As Action(Of Form) = Nothing)
-        Dim T As New Timer With {.Interval = 300}
-        AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Dialoge.Add(D.GetType().Name)
-                                   If Antwort IsNot Nothing Then Antwort(D)
-                                   D.DialogResult = DialogResult.OK
-                                   D.Close()
-                               Next
-                           End Sub
-        T.Start()
-        Try
-            Job()
-        Finally
-            T.Stop()
-        End Try
+        IdeStartTests.MitDialogen(Job, Sub(D)
+                                           Dialoge.Add(D.GetType().Name)
+                                           If Antwort IsNot Nothing Then Antwort(D)
+                                           D.DialogResult = DialogResult.OK
+                                           D.Close()
+                                       End Sub)
     End Sub
 
     ''' <summary>The main form as the program makes it (its start dialogs closed), and the editor of its active window with Text loaded.</summary>

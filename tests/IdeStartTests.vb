@@ -10,18 +10,34 @@ Public Class IdeStartTests
     Friend Shared Function Hauptform() As Global.ADbasic5.FHauptform
         Dim F As Global.ADbasic5.FHauptform = Global.ADbasic5.My.MyProject.Forms.FHauptform
         If Not F.Visible Then
-            Dim T As New Timer With {.Interval = 300}
-            AddHandler T.Tick, Sub()
-                                   For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                       Dialoge.Add(D.GetType().Name) : D.Close()
-                                   Next
-                               End Sub
-            T.Start()
-            F.Show()
-            T.Stop()
+            MitDialogen(AddressOf F.Show, Sub(D)
+                                              Dialoge.Add(D.GetType().Name) : D.Close()
+                                          End Sub)
             Starteditor = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster).DateiInfo.Dateiname
         End If
         Return F
+    End Function
+
+    ''' <summary>Runs Aktion while a timer hands each modal dialog it shows to Behandeln, which answers or closes it as a user would.</summary>
+    Friend Shared Sub MitDialogen(ByVal Aktion As Action, ByVal Behandeln As Action(Of Form))
+        Dim T As New Timer With {.Interval = 300}
+        AddHandler T.Tick, Sub()
+                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                   Behandeln(D)
+                               Next
+                           End Sub
+        T.Start()
+        Try
+            Aktion()
+        Finally
+            T.Stop()
+        End Try
+    End Sub
+
+    ''' <summary>The text of a message box (Mono's MessageBox form keeps it in msgbox_text); Nothing for another form.</summary>
+    Friend Shared Function Meldungstext(ByVal D As Form) As String
+        Dim Feld = D.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Return If(Feld Is Nothing, Nothing, CStr(Feld.GetValue(D)))
     End Function
 
     ''' <summary>The objects whose methods are joined to an event of Quelle (its VB backing field NameEvent).</summary>

@@ -10,19 +10,11 @@ Public Class WindowOptionsTests
     ''' <summary>Runs Tun; each modal dialog it shows goes to Fuellen (which may close it), else it is closed. Returns the dialogs' texts.</summary>
     Private Shared Function MitDialogen(ByVal Tun As Action, Optional ByVal Fuellen As Func(Of Form, Boolean) = Nothing) As List(Of String)
         Dim Gesehen As New List(Of String)
-        Dim T As New Timer With {.Interval = 200}
-        AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
-                                   Gesehen.Add(D.GetType().Name & ": " & String.Join(" ", D.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                   If Fuellen Is Nothing OrElse Not Fuellen(D) Then D.Close()
-                               Next
-                           End Sub
-        T.Start()
-        Try
-            Tun()
-        Finally
-            T.Stop()
-        End Try
+        IdeStartTests.MitDialogen(Tun, Sub(D)
+                                           If Not D.Visible Then Return
+                                           Gesehen.Add(D.GetType().Name & ": " & String.Join(" ", D.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                           If Fuellen Is Nothing OrElse Not Fuellen(D) Then D.Close()
+                                       End Sub)
         Return Gesehen
     End Function
 
