@@ -355,7 +355,7 @@ Partial Public Class FHauptform
             For Each childform As FEditorFenster In Me.MdiChildren
                 ' A window that is already open, visible or hidden, is reused. Its structure is
                 ' added and its own includes are followed using the same shared lists.
-                If Path.Combine(childform.DateiInfo.Pfad, childform.DateiInfo.Dateiname).ToLower = DateiMitPfad.ToLower Then
+                If childform.DateiInfo.DateiNameMitPfad.ToLower = DateiMitPfad.ToLower Then
                     Includeliste.Add(DateiMitPfad)
                     IncludeStrukturListe.Add(CType(childform.SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia).Struktur)
                     CType(childform.SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia).OpenIncludes(Includeliste, IncludeStrukturListe, Prozessor)
