@@ -5,6 +5,8 @@ Public Class HelpTests
     ''' <summary>The compiler path as CompilerPfade_Lesen sets it for a compiler registered in /opt/TICO.</summary>
     Private Const Compiler As String = "/opt/TICO/TICOCOMPILER.EXE"
     Private Const Hilfedatei As String = "/opt/TICO/ticobasic_eng.chm"
+    ''' <summary>Application.FilterMessage: hands a key to the message filters as Mono's message loop does.</summary>
+    Private Shared ReadOnly Filtern As Reflection.MethodInfo = GetType(Application).GetMethod("FilterMessage", Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
 
     ''' <summary>The main form as the program makes it, shown once; its modal start dialogs are cancelled.</summary>
     Private Shared Function Hauptform() As Global.ADbasic5.FHauptform
@@ -40,6 +42,9 @@ Public Class HelpTests
         Assert.Equal(New String() {
             "hhctrl: HH_DISPLAY_INDEX file=""" & Hilfedatei & """ keyword=""Par_1""",
             "hhctrl: HH_HELP_CONTEXT file=""" & Hilfedatei & """ id=1796289565"}, Zeilen)
+        ' F1 in the editor: no HelpRequested on its way up, so it reaches the menu's key, with the same request
+        Dim Taste = Message.Create(E.SyntaxEdit.Handle, &H100, New IntPtr(Keys.F1), IntPtr.Zero)
+        Assert.Equal(Zeilen, Hilfeaufrufe(Sub() Assert.True(Not CBool(Filtern.Invoke(Nothing, {Taste})) AndAlso E.SyntaxEdit.PreProcessMessage(Taste))))
     End Sub
 
     <Fact>
@@ -47,7 +52,6 @@ Public Class HelpTests
         Hauptform()
         ' F1 in the grid, handed to the message filters as Mono's message loop hands each key
         Dim Taste = Message.Create(Global.ADbasic5.My.MyProject.Forms.FPar.DgvParameter.Handle, &H100, New IntPtr(Keys.F1), IntPtr.Zero)
-        Dim Filtern = GetType(Application).GetMethod("FilterMessage", Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
         Dim Zeilen = Hilfeaufrufe(Sub() Assert.True(CBool(Filtern.Invoke(Nothing, New Object() {Taste}))))
         Assert.Equal(New String() {"hhctrl: HH_HELP_CONTEXT file=""" & Hilfedatei & """ id=20200"}, Zeilen)
     End Sub

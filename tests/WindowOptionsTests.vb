@@ -84,7 +84,37 @@ Public Class WindowOptionsTests
         ' Close All closes the visible editors
         F.WindowAktionen(Global.ADbasic5.FHauptform.eWindowAction.CloseAll)
         Assert.Empty(F.MdiChildren.Where(Function(c) c.Visible))
+        ' with no file open, Options > Process is off and the status bar shows no position
+        Assert.False(F.ActionOptionsProcess.Enabled)
+        Assert.Equal("", F.TSSLPos.Text)
         F.ActionFileNew.Execute()
+    End Sub
+
+    <Fact>
+    Public Sub WindowListPicksAndTabCloseBoxClosesItsOwnFile()
+        Dim F = Hauptform()
+        Dim Neu As New List(Of Global.ADbasic5.FEditorFenster)
+        For i = 1 To 3
+            F.ActionFileNew.Execute()
+            Neu.Add(Editor(F))
+        Next
+        Neu(0).DateiInfo.DateiTyp = Global.ADbasic5.ClassDateiInfo.eDateityp.LIB
+        ' the first file picked from the Window menu's list: its tab checked, Make Lib File on
+        F.WindowsMenu.DropDownItems.Cast(Of ToolStripItem)().Last(Function(i) i.Text.EndsWith(Neu(0).Text)).PerformClick()
+        Application.DoEvents()
+        Assert.Same(Neu(0), F.ActiveMdiChild)
+        Assert.True(CType(Neu(0).Reiter, ToolStripButton).Checked)
+        Assert.True(F.ActionBuildMakeLib.Enabled)
+        ' a click on the second tab's close box, in the strip's coordinates as Mono hands it
+        Dim Reiter = CType(Neu(1).Reiter, Global.ADbasic5.ClassExToolSTripButton)
+        F.ToolStripDateien.DrawToBitmap(New Bitmap(F.ToolStripDateien.Width, F.ToolStripDateien.Height), F.ToolStripDateien.ClientRectangle)
+        Dim Punkt = Reiter.Bounds.Location + CType(Reiter.ImageRect.Location, Size) + New Size(3, 3)
+        Const B = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        For Each Ereignis In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            GetType(ToolStrip).GetMethod(Ereignis, B).Invoke(F.ToolStripDateien, {New MouseEventArgs(MouseButtons.Left, 1, Punkt.X, Punkt.Y, 0)})
+        Next
+        Assert.False(Neu(1).Visible)
+        Assert.True(Neu(2).Visible)
     End Sub
 
     <Fact>
@@ -94,6 +124,11 @@ Public Class WindowOptionsTests
         MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Compiler),
                     Function(d)
                         If d IsNot CO Then Return False
+                        ' Do Not Access The Device greys the device box, and back
+                        CO.CheckBoxDoNotUse.Checked = True
+                        Assert.False(CO.DeviceBox1.Enabled)
+                        CO.CheckBoxDoNotUse.Checked = False
+                        Assert.True(CO.DeviceBox1.Enabled)
                         CO.ComboBoxSystem.Text = "ADwin-Pro II"
                         Assert.True(CO.DeviceBox1.DeviceNo_Setzen(2))
                         CO.ComboBoxModul.Text = "3"

@@ -27,8 +27,10 @@ Public Class ClassExToolSTripButton
     End Sub
     Protected Overrides Sub OnMouseUp(ByVal e As System.Windows.Forms.MouseEventArgs)
         ' A left click inside ImageRect closes the editor window and skips the base handler, so
-        ' MouseUp subscribers are not notified of that click.
-        If e.Button = Windows.Forms.MouseButtons.Left AndAlso ImageRect.Contains(e.X, e.Y) Then
+        ' MouseUp subscribers are not notified of that click. Mono hands in the point in the strip's
+        ' coordinates, Windows in the tab's own.
+        Dim Punkt As Point = If(Type.GetType("Mono.Runtime") Is Nothing, e.Location, e.Location - CType(Bounds.Location, Size))
+        If e.Button = Windows.Forms.MouseButtons.Left AndAlso ImageRect.Contains(Punkt) Then
             If Not _EditorFenster Is Nothing Then
                 _EditorFenster.Close()
                 Return

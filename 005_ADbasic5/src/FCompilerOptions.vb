@@ -77,7 +77,7 @@ Public Class FCompilerOptions
         SaveRegistryCompSettings()
     End Sub
 
-    Private Sub CheckBoxBoxDoNotUse_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CheckBoxBoxDoNotUse_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBoxDoNotUse.CheckedChanged
         DeviceBox1.Enabled = Not CType(sender, CheckBox).Checked
         If DeviceBox1.Enabled = False Then
             DeviceBox1.BackColor = SystemColors.Control

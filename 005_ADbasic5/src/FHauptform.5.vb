@@ -510,6 +510,8 @@ Partial Public Class FHauptform
         RemoveHandler Child.Reiter.MouseUp, AddressOf Child_Wechsel_Click
         FProject.Fenster_austragen(Child)
         Child.Reiter.Dispose()
+        ' Mono raises no MdiChildActivate when the last window has closed
+        If ActiveMdiChild Is Nothing Then FHauptform_MdiChildActivate(Me, EventArgs.Empty)
     End Sub
 
     Public Function istDatei_Fuer_diesen_Compiler(ByVal Datei As String) As Boolean

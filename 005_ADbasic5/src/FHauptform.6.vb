@@ -519,6 +519,11 @@ Partial Public Class FHauptform
         BookMarkButtonsEinstellen()
     End Sub
 
+    'Ein Fenster aus der Fensterliste: Mono aktiviert es erst nach diesem Klick und ohne MdiChildActivate
+    Private Sub WindowsMenu_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles WindowsMenu.DropDownItemClicked
+        BeginInvoke(New EventHandler(AddressOf FHauptform_MdiChildActivate), Me, EventArgs.Empty)
+    End Sub
+
 
     'Lesetz die Statusbar ein
     Private Sub Statusbar_Einstellen()

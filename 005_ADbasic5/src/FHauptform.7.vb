@@ -766,7 +766,7 @@ Partial Public Class FHauptform
 
     End Sub
 
-    Private Sub ToolStripTextBoxProcessDelay_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripTextBoxProcessDelay.Leave
+    Private Sub ToolStripTextBoxProcessDelay_Leave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripTextBoxProcessDelay.Leave, ToolStripTextBoxProcessDelay.LostFocus
         ToolStripTextBoxProcessDelay.BackColor = System.Drawing.SystemColors.Window
 
     End Sub

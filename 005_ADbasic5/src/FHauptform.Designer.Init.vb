@@ -310,6 +310,7 @@ Partial Class FHauptform
         Me.FensterlisteToolStripMenuItem.Text = "Window List"
         Me.HelpMenu.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpToolStripMenuItem, Me.ContentsToolStripMenuItem, Me.IndexToolStripMenuItem, Me.SearchToolStripMenuItem, Me.HotkeysToolStripMenuItem, Me.HelpToolStripMenuItem1, Me.ToolStripSeparator8, Me.FehlerToolStripMenuItem, Me.AboutToolStripMenuItem})
         Me.HelpMenu.Text = "&Help"
+        Me.HelpToolStripMenuItem.ShortcutKeys = System.Windows.Forms.Keys.F1
         Me.HelpToolStripMenuItem.Text = "&Keyword Help"
         Me.ContentsToolStripMenuItem.Text = "&Contents"
         Me.IndexToolStripMenuItem.Text = "&Index"

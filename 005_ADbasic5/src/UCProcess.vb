@@ -35,7 +35,7 @@ Public Class UCProcess
         tstbDelay.BackColor = Color.Yellow
     End Sub
 
-    Private Sub tstbDelay_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tstbDelay.Leave
+    Private Sub tstbDelay_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles tstbDelay.Leave, tstbDelay.LostFocus
         tstbDelay.BackColor = SystemColors.Window
     End Sub
 
