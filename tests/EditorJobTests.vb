@@ -76,6 +76,47 @@ Public Class EditorJobTests
     End Sub
 
     <Fact>
+    Public Sub ANewTextAfterOneNotFoundIsSearchedAfresh()
+        Dim F As Global.ADbasic5.FHauptform = Nothing
+        Dim SE = Editor("Alpha 1" & vbCrLf & "Alpha 2" & vbCrLf & "Alpha 3", F)
+        Dim D = F.ADbasicSearch
+        SE.Position = New Point(0, 0)
+        D.cbFindWhat.Text = "Alpha"
+        Run(Sub() F.ActionFindNext.Execute())
+        D.cbFindWhat.Text = "Zzz"
+        Dialoge.Clear()
+        Run(Sub() F.ActionFindNext.Execute())
+        Assert.Single(Dialoge)
+        ' "Alpha" again: the next one, without a message
+        D.cbFindWhat.Text = "Alpha"
+        Dialoge.Clear()
+        Run(Sub() F.ActionFindNext.Execute())
+        Assert.Empty(Dialoge)
+        Assert.Equal(New Point(0, 1), SE.Selection.First)
+    End Sub
+
+    <Fact>
+    Public Sub ReplaceAllAfterReplaceCountsEveryReplacement()
+        Dim F As Global.ADbasic5.FHauptform = Nothing
+        Dim SE = Editor("Alpha 1" & vbCrLf & "Alpha 2" & vbCrLf & "Alpha 3" & vbCrLf & "Alpha 4", F)
+        Dim D = F.ADbasicSearch
+        SE.Position = New Point(0, 0)
+        F.ActionReplace.Execute()
+        D.cbFindWhat.Text = "Alpha"
+        D.cbReplaceWith.Text = "Beta"
+        Run(Sub() F.ActionFindNext.Execute())
+        D.btReplace.PerformClick()
+        Dim Meldung As String = Nothing
+        IdeStartTests.MitDialogen(Sub() D.btReplaceAll.PerformClick(), Sub(M)
+                                                                           Meldung = IdeStartTests.Meldungstext(M) : M.Close()
+                                                                       End Sub)
+        D.Close()
+        Assert.DoesNotContain("Alpha", SE.Text)
+        ' Replace replaced the first; Replace All the other three
+        Assert.StartsWith("3 ", Meldung)
+    End Sub
+
+    <Fact>
     Public Sub FindBoxTakesTheSelectionOrTheWordAtTheCaret()
         Dim F As Global.ADbasic5.FHauptform = Nothing
         Dim SE = Editor(Quelle, F)

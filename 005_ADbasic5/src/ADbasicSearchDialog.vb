@@ -354,13 +354,12 @@ Public Class ADbasicSearchDialog
         Dim foundMatch As Match = Nothing
         Dim sOptions As SearchOptions = Options
 
-        ' A pending match selected by Find Next is replaced first, then the rest of the document.
-        If (Not mySearch.FirstSearch) And (cbFindWhat.Text = saveText) And mySearch.NeedReplaceCurrent(foundMatch) Then
-            mySearch.ReplaceCurrent(cbReplaceWith.Text, sOptions, foundMatch)
-        End If
-
         ' i sums the counts from all editors; iDummy receives the count for one editor at a time.
         Dim i As Integer = 0, iDummy As Integer
+        ' A pending match selected by Find Next is replaced first, then the rest of the document.
+        If (Not mySearch.FirstSearch) And (cbFindWhat.Text = saveText) And mySearch.NeedReplaceCurrent(foundMatch) Then
+            If mySearch.ReplaceCurrent(cbReplaceWith.Text, sOptions, foundMatch) Then i = 1
+        End If
         Dim b As Boolean = mySearch.ReplaceAll(cbFindWhat.Text, cbReplaceWith.Text, _
                                                Options, GetExpression, iDummy, r)
         If b Then

@@ -76,6 +76,8 @@ Namespace QWhale.Editor
         ''' </summary>
         Public Function ExecutePrintPreviewDialog() As DialogResult
             If PrinterSettings.IsValid Then
+                ' Mono's preview control takes the document over only from a controller without a status dialog
+                PrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController()
                 PrintPreviewDialog.Document = PrintDocument
                 Return PrintPreviewDialog.ShowDialog()
             End If
@@ -125,6 +127,8 @@ Namespace QWhale.Editor
                 MessageBox.Show(New System.Drawing.Printing.InvalidPrinterException(PrinterSettings).Message, "Print", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 Return
             End If
+            ' to the printer, not to a preview controller left on the document
+            PrintDocument.PrintController = New System.Drawing.Printing.StandardPrintController()
             PrintDocument.Print()
         End Sub
 

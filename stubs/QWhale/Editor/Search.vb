@@ -24,7 +24,7 @@ Namespace QWhale.Editor
             End Set
         End Property
 
-        ''' <summary>True until Find has been called.</summary>
+        ''' <summary>True until Find has been called, and again after a search that found nothing.</summary>
         Public ReadOnly Property FirstSearch() As Boolean
             Get
                 Return mFirstSearch
@@ -80,7 +80,7 @@ Namespace QWhale.Editor
         ''' <summary>
         ''' Searches from a point forward or backward and selects the match. With ContinueSearch it
         ''' goes on from the other end of the scope, until it comes back to where Find began: then
-        ''' it is False (the start is reached) and the next call begins the round again.
+        ''' it is False (the start is reached) and the next search starts afresh, as after any search that found nothing.
         ''' </summary>
         Private Function SearchFrom(ByVal from As Point, ByVal up As Boolean) As Boolean
             If mSearchRegex Is Nothing Then Return False
@@ -93,6 +93,7 @@ Namespace QWhale.Editor
             If m IsNot Nothing AndAlso mWrapped AndAlso Selection.Less(New Point(m.Index, line), mSearchStart) = up Then m = Nothing
             If m Is Nothing Then
                 mWrapped = False
+                mFirstSearch = True
                 Return False
             End If
             Return SelectMatch(line, m, up)

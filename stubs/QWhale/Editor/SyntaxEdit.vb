@@ -39,6 +39,7 @@ Namespace QWhale.Editor
         Private ReadOnly mFonts As New Dictionary(Of FontStyle, Font)
         Private mTopRow As Integer
         Private mLeftCol As Integer
+        Private mScrollPending As Boolean
         Private mCaretOn As Boolean = True
         Private mDesiredCol As Integer = -1
         Private mMouseSelecting As Boolean
@@ -534,9 +535,11 @@ Namespace QWhale.Editor
             End Get
         End Property
 
-        ''' <summary>Scrolls so that the caret is inside the visible rows and columns.</summary>
+        ''' <summary>Scrolls so that the caret is inside the visible rows and columns; a view without room for a character does so once it has its size.</summary>
         Friend Sub ScrollToCaret()
             If Not IsHandleCreated Then Return
+            mScrollPending = TextAreaHeight < LineHeight OrElse TextAreaWidth - TextLeft < CharWidth
+            If mScrollPending Then Return
             Dim p As Point = mSource.Position
             Dim row As Integer = mOutlining.LineToDisplay(p.Y)
             If row < mTopRow Then mTopRow = row
@@ -587,7 +590,7 @@ Namespace QWhale.Editor
 
         Protected Overrides Sub OnResize(ByVal e As EventArgs)
             MyBase.OnResize(e)
-            UpdateScrollBars()
+            If mScrollPending Then ScrollToCaret() Else UpdateScrollBars()
         End Sub
 
         Protected Overrides Sub OnHandleCreated(ByVal e As EventArgs)
