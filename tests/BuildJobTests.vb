@@ -2,16 +2,6 @@
 ' buttons, the About box), with the compiler stand-in of stubs/TiCoCompiler, built beside the tests, as the compiler.
 Public Class BuildJobTests
 
-    ''' <summary>Runs Aktion while a timer closes the modal dialogs it shows, as a user closes them; returns their texts.</summary>
-    Private Shared Function MitDialogen(ByVal Aktion As Action) As List(Of String)
-        Dim Texte As New List(Of String)
-        IdeStartTests.MitDialogen(Aktion, Sub(D)
-                                              Texte.Add(If(IdeStartTests.Meldungstext(D), D.GetType().Name))
-                                              D.Close()
-                                          End Sub)
-        Return Texte
-    End Function
-
     ''' <summary>The main form as the program makes it, shown once, with the compiler path set to the stand-in.</summary>
     Private Shared Function Hauptform() As Global.ADbasic5.FHauptform
         Dim F = IdeStartTests.Hauptform()
@@ -36,7 +26,7 @@ Public Class BuildJobTests
     Public Sub CompileShowsErrorsJumpsToTheLineAndLoadsAGoodProgram()
         Dim F = Hauptform()
         Dim FE = F.neues_Editorfenster(Quelle("bad.bas", "Process_Number = 3", "Event:", "  If Par_1 > 3 Then", "    Par_2 = 1"), True)
-        MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.Compile))
+        IdeStartTests.MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.Compile))
         Assert.Equal("Compile: " & FE.DateiInfo.DateiNameMitPfad, Ausgabe(F)(0))
         Assert.Contains("Compiling " & FE.DateiInfo.DateiNameMitPfad, Ausgabe(F))
         Dim Fehler = F.OutputFenster.InfoListe.Zeilen.Single(Function(z) z.ZeilenTyp = Global.ADbasic5.ClassInfoZeile.eZeilenTyp.Fehler)
@@ -54,8 +44,8 @@ Public Class BuildJobTests
         F.clADwinTimer.ADwin.Boot("adwin11.btl", 0)
         F.clADwinTimer.ADwin.Load_Process(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(BuildJobTests).Assembly.Location), "TicoBasicDrvP.TBC"))
         F.clADwinTimer.ADwin.Start_Process(13)
-        MitDialogen(Sub() F.ExAktionen(Global.ADbasic5.FHauptform.eExAction.Boot))
-        Assert.Empty(MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.Compile)))
+        IdeStartTests.MitDialogen(Sub() F.ExAktionen(Global.ADbasic5.FHauptform.eExAction.Boot))
+        Assert.Empty(IdeStartTests.MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.Compile)))
         Assert.DoesNotContain(F.OutputFenster.InfoListe.Zeilen, Function(z) z.ZeilenTyp = Global.ADbasic5.ClassInfoZeile.eZeilenTyp.Fehler)
         Dim Zeile = Global.ADbasic5.My.MyProject.Forms.FProcess.UCProcesses.Single(Function(u) u.ProzessNr = 3)
         Dim Bis = Now.AddSeconds(5)
@@ -74,8 +64,8 @@ Public Class BuildJobTests
         IO.File.WriteAllLines(IO.Path.Combine(Ordner, "mylib.bas"), {"'<TiCoBasic Header, Headerversion 001.001>", "' Lib_File = Yes", "'<Header End>", "Lib_Function twice(x)", "  twice = x * 2", "Lib_EndFunction"})
         Dim Projekt = IO.Path.Combine(Ordner, "p.tbp")
         IO.File.WriteAllLines(Projekt, {"TiCoBasic Project File 1", "2", "44 0 1 -1 -1 -1 -1 0 0 800 600", """.\main.bas"" 0 44 0 1 -1 -1 -1 -1 0 0 600 400", """.\mylib.bas"" 1"})
-        MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FProject.LadeProjekt(F, Projekt))
-        MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.Compile))
+        IdeStartTests.MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FProject.LadeProjekt(F, Projekt))
+        IdeStartTests.MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.Compile))
         Dim Zeilen = Ausgabe(F)
         Assert.StartsWith("Create Lib File: ", Zeilen(0))
         Assert.StartsWith("Error: No licence for Make Bin File / Make Lib File file: ", Zeilen(1))
@@ -93,9 +83,9 @@ Public Class BuildJobTests
         Dim F = Hauptform()
         Dim FE = F.neues_Editorfenster(Quelle("x.bas", "Process_Number = 1", "Event:", "  Par_4 = 1"), True)
         Dim Keine = "You have no License to execute this function!"
-        Assert.Equal({Keine}, MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.MakeBin)))
-        Assert.Equal({Keine}, MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.MakeLib)))
-        Assert.Equal({Keine}, MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FPar.Scanbutton_doClick()))
+        Assert.Equal({Keine}, IdeStartTests.MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.MakeBin)))
+        Assert.Equal({Keine}, IdeStartTests.MitDialogen(Sub() F.BuildAktionen(Global.ADbasic5.FHauptform.eBuildAction.MakeLib)))
+        Assert.Equal({Keine}, IdeStartTests.MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FPar.Scanbutton_doClick()))
         Assert.False(IO.File.Exists(IO.Path.ChangeExtension(FE.DateiInfo.DateiNameMitPfad, ".TI1")))
         FE.Par_Benutzung(4) = True
         Global.ADbasic5.My.MyProject.Forms.FPar.TspOben.Items(1).PerformClick()

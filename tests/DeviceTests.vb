@@ -9,17 +9,7 @@ Public Class DeviceTests
         If MF.FHauptform.Visible Then MF.FHauptform.clADwinTimer.Timer_ist_an = False
     End Sub
 
-    ''' <summary>The texts of the modal dialogs shown while Mit_Dialogen ran, each closed as a user closes it.</summary>
-    Private Shared ReadOnly Meldungen As New List(Of String)
-
     Private Shared ReadOnly MF As Global.ADbasic5.My.MyProject.MyForms = Global.ADbasic5.My.MyProject.Forms
-
-    ''' <summary>Runs Aktion while a timer closes every modal dialog, keeping its text (a message box's text, else its caption).</summary>
-    Private Shared Sub Mit_Dialogen(ByVal Aktion As Action)
-        IdeStartTests.MitDialogen(Aktion, Sub(D)
-                                              Meldungen.Add(If(IdeStartTests.Meldungstext(D), D.Text)) : D.Close()
-                                          End Sub)
-    End Sub
 
     Private Shared Function Hauptform() As Global.ADbasic5.FHauptform
         Return IdeStartTests.Hauptform()
@@ -87,9 +77,9 @@ Public Class DeviceTests
         Dim Feld = GetType(Global.ADbasic5.FCompilerOptions).GetField("intADwinSystem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Dim Alt = Feld.GetValue(MF.FCompilerOptions)
         Feld.SetValue(MF.FCompilerOptions, CInt(Global.ADbasic5.FCompilerOptions.eADwinSystem.GoldII))
-        Meldungen.Clear()
+        Dim Meldungen As List(Of String)
         Try
-            Mit_Dialogen(Sub() F.ExAktionen(Global.ADbasic5.FHauptform.eExAction.Boot))
+            Meldungen = IdeStartTests.MitDialogen(Sub() F.ExAktionen(Global.ADbasic5.FHauptform.eExAction.Boot))
         Finally
             Feld.SetValue(MF.FCompilerOptions, Alt)
         End Try
@@ -163,9 +153,8 @@ Public Class DeviceTests
         Grid.CurrentCell = Grid.Item(0, 4)
         Assert.True(MF.FPar.Eingabe_Pruefen("123"))
         Assert.True(Warten(Function() F.clADwinTimer.ADwinDaten.Parameter(5) = 123 AndAlso CStr(Grid.Item(0, 4).Value) = "123"))
-        Meldungen.Clear()
         Dim Ergebnis As Boolean = True
-        Mit_Dialogen(Sub() Ergebnis = MF.FPar.Eingabe_Pruefen("12x"))
+        Dim Meldungen = IdeStartTests.MitDialogen(Sub() Ergebnis = MF.FPar.Eingabe_Pruefen("12x"))
         Assert.False(Ergebnis)
         Assert.Contains("Not a valid integer value", Meldungen)
         Dim Tick = CLng(MF.FRegister.TBTimer.Text)
@@ -190,9 +179,11 @@ Public Class DeviceTests
     End Sub
 
     <Fact>
-    Public Sub LoadBinFileShowsItsProcessLoaded()
+    Public Sub LoadBinFileFromToolsMenuShowsItsProcessLoaded()
         Dim F = Initialisiert()
-        Assert.Equal(Global.ADbasic5.ClassTiCo.retTyp.OK, TiCo(F).LoadProcess_TiCo(TI1("Low2.bas", 2, 1, 500, 300)))
+        Dim Datei = TI1("Low2.bas", 2, 1, 500, 300)
+        Dim Gesehen = IdeStartTests.MitDialogen(Sub() F.LoadBinFileToolStripMenuItem.PerformClick(), Function(D) FileProjectEditTests.Waehlen(D, Datei))
+        Assert.Equal(2, Gesehen.Count)
         Dim Zeile = MF.FProcess.UCProcesses.First(Function(z) z.ProzessNr = 2)
         Assert.True(Warten(Function() Zeile.ToolStripLabel2.Text = "stopped" AndAlso Zeile.tstbDelay.Text = "500"))
         Assert.True(Zeile.Enabled)
@@ -204,11 +195,10 @@ Public Class DeviceTests
         Dim F = Initialisiert()
         Dim Leer = TiCo(F)
         Leer.ModulNr = 2
-        Meldungen.Clear()
         Dim Ergebnis As Global.ADbasic5.ClassTiCo.retTyp
-        Mit_Dialogen(Sub() Ergebnis = Leer.LoadProcess_TiCo(TI1("Blink.bas", 1, 0, 2000, 40)))
+        Dim Meldungen = IdeStartTests.MitDialogen(Sub() Ergebnis = Leer.LoadProcess_TiCo(TI1("Blink.bas", 1, 0, 2000, 40)))
         Assert.Equal(Global.ADbasic5.ClassTiCo.retTyp.TiCoFehlercode, Ergebnis)
-        Mit_Dialogen(Sub() Ergebnis = TiCo(F).LoadProcess_TiCo(TI1("Five.bas", 5, 0, 1000, 4)))
+        Meldungen.AddRange(IdeStartTests.MitDialogen(Sub() Ergebnis = TiCo(F).LoadProcess_TiCo(TI1("Five.bas", 5, 0, 1000, 4))))
         Assert.Equal(Global.ADbasic5.ClassTiCo.retTyp.TiCoFehlercode, Ergebnis)
         Assert.Equal({"No TiCo found at this module address !", "Invalid processor number !"}, Meldungen.ToArray())
     End Sub

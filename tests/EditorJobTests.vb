@@ -1,23 +1,10 @@
 ' The editor jobs of the IDE that reach the editor replacement beyond its core, run through the IDE's own actions and
-' search dialog on the editor window the start opens: find, replace, mark all, captions, go to line, declaration info,
-' code snippets, print preview.
+' search dialog on the editor window the start opens: find, find selected, replace, mark all, go to line, declaration
+' info, code snippets, print preview, a name dropped from the Declarations window.
 Public Class EditorJobTests
 
-    ''' <summary>The forms that came up modal while Run ran, by type name.</summary>
-    Private Shared ReadOnly Dialoge As New List(Of String)
-
-    ''' <summary>Runs a job; each modal form it shows is handed to Antwort (which may fill it in), then closed as OK.</summary>
-    Private Shared Sub Run(ByVal Job As Action, Optional ByVal Antwort As Action(Of Form) = Nothing)
-        IdeStartTests.MitDialogen(Job, Sub(D)
-                                           Dialoge.Add(D.GetType().Name)
-                                           If Antwort IsNot Nothing Then Antwort(D)
-                                           D.DialogResult = DialogResult.OK
-                                           D.Close()
-                                       End Sub)
-    End Sub
-
     ''' <summary>The main form as the program makes it (its start dialogs closed), and the editor of its active window with Text loaded.</summary>
-    Private Shared Function Editor(ByVal Text As String, ByRef F As Global.ADbasic5.FHauptform) As QWhale.Editor.SyntaxEdit
+    Friend Shared Function Editor(ByVal Text As String, ByRef F As Global.ADbasic5.FHauptform) As QWhale.Editor.SyntaxEdit
         F = IdeStartTests.Hauptform()
         Dim SE = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster).SyntaxEdit
         SE.Text = Text
@@ -35,16 +22,15 @@ Public Class EditorJobTests
         D.cbFindWhat.Text = "x"
         D.chbMatchWholeWord.Checked = True
         SE.Position = New Point(1, 0)
-        Dim Gefunden As New List(Of Point)
+        Dim Gefunden As New List(Of Point), Dialoge As List(Of String) = Nothing
         For i = 1 To 3
-            Dialoge.Clear()
-            Run(Sub() F.ActionFindNext.Execute())
+            Dialoge = IdeStartTests.MitDialogen(Sub() F.ActionFindNext.Execute())
             Gefunden.Add(SE.Selection.First)
         Next
         ' from the caret on, whole words only; then round to the start; back at the start the dialog says so
         Assert.Equal(New Point() {New Point(8, 1), New Point(0, 0), New Point(0, 0)}, Gefunden)
         Assert.Single(Dialoge)
-        Run(Sub() F.FindNextToolStripMenuItem1.PerformClick())
+        IdeStartTests.MitDialogen(Sub() F.FindNextToolStripMenuItem1.PerformClick())
         Assert.Equal(New Point(8, 1), SE.Selection.First)
         D.chbMatchWholeWord.Checked = False
     End Sub
@@ -60,8 +46,7 @@ Public Class EditorJobTests
         D.chbUseRegularExpressions.Checked = True
         D.cbFindWhat.Text = "(\w) = (\d)"
         D.cbReplaceWith.Text = "$2 = $1"
-        Dialoge.Clear()
-        Run(Sub() D.btReplaceAll.PerformClick())
+        Dim Dialoge = IdeStartTests.MitDialogen(Sub() D.btReplaceAll.PerformClick())
         Assert.Equal("1 = a" & vbCrLf & "2 = b" & vbCrLf & "c", SE.Text)
         Assert.Single(Dialoge)
         ' history kept, most recent first
@@ -82,16 +67,12 @@ Public Class EditorJobTests
         Dim D = F.ADbasicSearch
         SE.Position = New Point(0, 0)
         D.cbFindWhat.Text = "Alpha"
-        Run(Sub() F.ActionFindNext.Execute())
+        IdeStartTests.MitDialogen(Sub() F.ActionFindNext.Execute())
         D.cbFindWhat.Text = "Zzz"
-        Dialoge.Clear()
-        Run(Sub() F.ActionFindNext.Execute())
-        Assert.Single(Dialoge)
+        Assert.Single(IdeStartTests.MitDialogen(Sub() F.ActionFindNext.Execute()))
         ' "Alpha" again: the next one, without a message
         D.cbFindWhat.Text = "Alpha"
-        Dialoge.Clear()
-        Run(Sub() F.ActionFindNext.Execute())
-        Assert.Empty(Dialoge)
+        Assert.Empty(IdeStartTests.MitDialogen(Sub() F.ActionFindNext.Execute()))
         Assert.Equal(New Point(0, 1), SE.Selection.First)
     End Sub
 
@@ -104,12 +85,9 @@ Public Class EditorJobTests
         F.ActionReplace.Execute()
         D.cbFindWhat.Text = "Alpha"
         D.cbReplaceWith.Text = "Beta"
-        Run(Sub() F.ActionFindNext.Execute())
+        IdeStartTests.MitDialogen(Sub() F.ActionFindNext.Execute())
         D.btReplace.PerformClick()
-        Dim Meldung As String = Nothing
-        IdeStartTests.MitDialogen(Sub() D.btReplaceAll.PerformClick(), Sub(M)
-                                                                           Meldung = IdeStartTests.Meldungstext(M) : M.Close()
-                                                                       End Sub)
+        Dim Meldung = IdeStartTests.MitDialogen(Sub() D.btReplaceAll.PerformClick()).Single()
         D.Close()
         Assert.DoesNotContain("Alpha", SE.Text)
         ' Replace replaced the first; Replace All the other three
@@ -122,35 +100,37 @@ Public Class EditorJobTests
         Dim SE = Editor(Quelle, F)
         Dim D = F.ADbasicSearch
         SE.Position = New Point(6, 0)
-        Run(Sub() F.ActionFind.Execute())
+        IdeStartTests.MitDialogen(Sub() F.ActionFind.Execute())
         Assert.Equal("Zaehler", D.cbFindWhat.Text)
         D.Close()
         SE.Selection.SelectLine()
-        Run(Sub() F.ActionFind.Execute())
+        IdeStartTests.MitDialogen(Sub() F.ActionFind.Execute())
         Assert.Equal("Dim Zaehler As Long", D.cbFindWhat.Text)
         D.Close()
     End Sub
 
     <Fact>
-    Public Sub DialogCaptionsFollowLocalize()
+    Public Sub FindNextAndPreviousSelectedSearchTheWordAtTheCaret()
         Dim F As Global.ADbasic5.FHauptform = Nothing
-        Editor("", F)
-        Dim D = F.ADbasicSearch
-        D.IsReplace = False
-        QWhale.Common.StringConsts.Localize(Globalization.CultureInfo.GetCultureInfo("de"))
-        D.IsReplace = True
-        Assert.Equal("Ersetzen", D.Text)
-        QWhale.Common.StringConsts.Localize(Globalization.CultureInfo.GetCultureInfo("en"))
-        D.IsReplace = False
-        Assert.Equal("Find", D.Text)
-        Assert.Equal(New String() {"a", ""}, QWhale.Common.StrItem.Split("a" & vbCrLf))
+        Dim SE = Editor(Quelle, F)
+        ' "Zaehler" at the caret in line 6: the next is the second on that line, the one before the line's first that of line 1
+        SE.Position = New Point(4, 5)
+        IdeStartTests.MitDialogen(Sub() F.FindNextSelectedToolStripMenuItem.PerformClick())
+        Assert.Equal(New Point(12, 5), SE.Selection.First)
+        SE.Position = New Point(2, 5)
+        IdeStartTests.MitDialogen(Sub() F.FindPreviousSelectedToolStripMenuItem.PerformClick())
+        Assert.Equal(New Point(4, 0), SE.Selection.First)
+        Assert.Equal("Zaehler", F.ADbasicSearch.cbFindWhat.Text)
     End Sub
 
     <Fact>
     Public Sub GotoLineMovesTheCaret()
         Dim F As Global.ADbasic5.FHauptform = Nothing
         Dim SE = Editor(Quelle, F)
-        Run(Sub() F.ActionGotoLine.Execute(), Sub(D) D.Controls.OfType(Of NumericUpDown)().Single().Value = 5)
+        IdeStartTests.MitDialogen(Sub() F.ActionGotoLine.Execute(), Function(D)
+                                                                         D.Controls.OfType(Of NumericUpDown)().Single().Value = 5
+                                                                         Return DialogResult.OK
+                                                                     End Function)
         Assert.Equal(New Point(0, 4), SE.Position)
     End Sub
 
@@ -180,8 +160,11 @@ Public Class EditorJobTests
         Dim F As Global.ADbasic5.FHauptform = Nothing
         Dim SE = Editor(String.Join(vbCrLf, Enumerable.Repeat(Quelle, 12)), F)
         Dim Seiten As New List(Of Bitmap)
-        Run(Sub() F.ActionFilePrintPreview.Execute(),
-            Sub(D) Seiten.AddRange(D.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of PictureBox)().Select(Function(p) New Bitmap(p.Image))))
+        IdeStartTests.MitDialogen(Sub() F.ActionFilePrintPreview.Execute(),
+                                  Function(D)
+                                      Seiten.AddRange(D.Controls.OfType(Of FlowLayoutPanel)().Single().Controls.OfType(Of PictureBox)().Select(Function(p) New Bitmap(p.Image)))
+                                      Return DialogResult.OK
+                                  End Function)
         ' the hidden print editor shares the active one's text; 84 lines take two A4 pages, each with its header band drawn
         Assert.Same(SE.Source, F.PrintEditFenster.SyntaxEdit.Source)
         Assert.Equal(2, Seiten.Count)
@@ -205,6 +188,23 @@ Public Class EditorJobTests
         SE.mSnippetMenu.Close()
         Punkt.PerformClick()
         Assert.Equal("  xFor i = 1 To 10" & vbCrLf & "    " & vbCrLf & "  Next i", SE.Text)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedDeclarationNameIsInsertedUnderTheMouseAsOneUndoStep()
+        Dim F As Global.ADbasic5.FHauptform = Nothing
+        Dim SE = Editor("Event:" & vbCrLf & "  Par_1 = " & vbCrLf & "  Par_2 = 2", F)
+        ' the data LV_ItemDrag's DoDragDrop(S, Move) hands on, over character 10 of line 2
+        Dim Daten As New DataObject("Data_1")
+        Dim P = SE.PointToScreen(SE.TextToClient(New Point(10, 1)) + New Size(1, SE.LineHeight \ 2))
+        Dim E As New DragEventArgs(Daten, 1, P.X, P.Y, DragDropEffects.Move, DragDropEffects.None)
+        Const B = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnDragOver", B).Invoke(SE, New Object() {E})
+        Assert.Equal(DragDropEffects.Move, E.Effect)
+        GetType(Control).GetMethod("OnDragDrop", B).Invoke(SE, New Object() {E})
+        Assert.Equal("  Par_1 = Data_1", SE.Lines(1))
+        SE.Source.Undo()
+        Assert.Equal("  Par_1 = ", SE.Lines(1))
     End Sub
 
 End Class

@@ -10,34 +10,6 @@ Public Class FileProjectEditTests
         Return IdeStartTests.Hauptform()
     End Function
 
-    ''' <summary>Runs Aktion while a timer answers each modal dialog once with Antwort (None: Antwort closed it itself);
-    ''' returns the dialogs' type names and texts.</summary>
-    Private Shared Function Antworten(ByVal Aktion As Action, ByVal Antwort As Func(Of Form, DialogResult)) As String
-        Dim Gesehen As New List(Of String)
-        Dim Erledigt As New HashSet(Of Form)
-        Dim T As New Timer With {.Interval = 200}
-        AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso Not Erledigt.Contains(x)).Reverse().ToList()
-                                   Erledigt.Add(D)
-                                   Gesehen.Add(D.GetType().Name & ":" & String.Join("|", Texte(D)))
-                                   Dim R = Antwort(D)
-                                   If R <> DialogResult.None Then D.DialogResult = R
-                                   Exit For
-                               Next
-                           End Sub
-        T.Start()
-        Try
-            Aktion()
-        Finally
-            T.Stop()
-        End Try
-        Return String.Join(" / ", Gesehen)
-    End Function
-
-    Private Shared Function Texte(ByVal C As Control) As IEnumerable(Of String)
-        Return New String() {C.Text}.Concat(C.Controls.Cast(Of Control)().SelectMany(Function(x) Texte(x)))
-    End Function
-
     ''' <summary>A non-public field or property of Obj (declared on Typ or Obj's own type).</summary>
     Private Shared Function Glied(ByVal Obj As Object, ByVal Name As String, Optional ByVal Typ As Type = Nothing) As Object
         Typ = If(Typ, Obj.GetType())
@@ -48,7 +20,7 @@ Public Class FileProjectEditTests
     End Function
 
     ''' <summary>Fills the file dialog D as a user does (file type by filter index, name) and presses its Open/Save button.</summary>
-    Private Shared Function Waehlen(ByVal D As Form, ByVal Pfad As String, Optional ByVal Filter As Integer = 0) As DialogResult
+    Friend Shared Function Waehlen(ByVal D As Form, ByVal Pfad As String, Optional ByVal Filter As Integer = 0) As DialogResult
         If D.GetType().Name <> "DialogForm" Then Return DialogResult.Yes
         Dim FD = Glied(D, "owner")
         If Filter > 0 Then CType(Glied(FD, "fileTypeComboBox", GetType(FileDialog)), ComboBox).SelectedIndex = Filter - 1
@@ -80,7 +52,7 @@ Public Class FileProjectEditTests
     End Function
 
     Private Shared Sub AlleSchliessen(ByVal F As Global.ADbasic5.FHauptform, Optional ByVal Neu As Boolean = False)
-        Antworten(Sub()
+        IdeStartTests.MitDialogen(Sub()
                       For Each C In F.MdiChildren : C.Close() : Next
                   End Sub, Function(D) DialogResult.No)
         ' a test leaves an untitled editor open, as the IDE starts
@@ -98,9 +70,9 @@ Public Class FileProjectEditTests
         ' Open through the dialog: a TiCoBasic header opens; an ADbasic header offers the FDatei dialog (cancelled: nothing opens)
         Dim A = Datei("open.bas", Kopf & "Event:" & vbCrLf & "  Par_1 = 1" & vbCrLf & "  Par_2 = 2" & vbCrLf)
         Dim B = Datei("adb.bas", "'<ADbasic Header, Headerversion 001.001>" & vbCrLf & "Event:" & vbCrLf)
-        Antworten(Sub() F.OpenToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, A))
+        IdeStartTests.MitDialogen(Sub() F.OpenToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, A))
         Assert.Equal("open.bas", Aktiv(F).DateiInfo.Dateiname)
-        Assert.Contains("FDatei:", Antworten(Sub() Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(B), Function(D) Druecken(D, "BCancel")))
+        Assert.StartsWith("FDatei:", IdeStartTests.MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(B), Function(D) Druecken(D, "BCancel"))(0))
         Assert.Null(Offen(F, "adb.bas"))
         ' Save: header with the process settings and the bookmark, the .BAK copy, the star gone
         Dim E = Offen(F, "open.bas")
@@ -119,18 +91,18 @@ Public Class FileProjectEditTests
         ' changed on disk: Save offers FDateiGeaendertDialog, "load from disk" loads the other version
         IO.File.WriteAllText(A, Kopf & "Event:" & vbCrLf & "  Par_9 = 9" & vbCrLf)
         IO.File.SetLastWriteTime(A, DateTime.Now.AddMinutes(1))
-        Assert.Contains("FDateiGeaendertDialog:", Antworten(Sub() F.SaveToolStripMenuItem.PerformClick(), Function(D) Druecken(D, "BLaden")))
+        Assert.StartsWith("FDateiGeaendertDialog:", IdeStartTests.MitDialogen(Sub() F.SaveToolStripMenuItem.PerformClick(), Function(D) Druecken(D, "BLaden"))(0))
         Assert.Contains("Par_9", E.SyntaxEdit.Text)
         ' Save As with the Lib filter: type LIB by the filter, the LIB header, the tab renamed
-        Antworten(Sub() F.SaveAsToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, IO.Path.Combine(Ordner, "lib1"), 3))
+        IdeStartTests.MitDialogen(Sub() F.SaveAsToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, IO.Path.Combine(Ordner, "lib1"), 3))
         Assert.Equal(Global.ADbasic5.ClassDateiInfo.eDateityp.LIB, E.DateiInfo.DateiTyp)
         Assert.Matches("' Lib_File +\= Yes", IO.File.ReadAllText(IO.Path.Combine(Ordner, "lib1.bas")))
         Assert.Equal("lib1.bas", E.DateiInfo.Dateiname)
         ' Close with its save prompt: Cancel keeps the window, No closes it and leaves the file
         E.SyntaxEdit.Lines.Add("  Par_4 = 4")
-        Assert.Contains("MessageBoxForm:", Antworten(Sub() F.CloseToolStripMenuItem.PerformClick(), Function(D) DialogResult.Cancel))
+        Assert.Contains("lib1.bas", IdeStartTests.MitDialogen(Sub() F.CloseToolStripMenuItem.PerformClick(), Function(D) DialogResult.Cancel)(0))
         Assert.Same(E, Offen(F, "lib1.bas"))
-        Antworten(Sub() F.CloseToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() F.CloseToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
         Assert.Null(Offen(F, "lib1.bas"))
         Assert.DoesNotContain("Par_4", IO.File.ReadAllText(IO.Path.Combine(Ordner, "lib1.bas")))
         AlleSchliessen(F, True)
@@ -165,7 +137,7 @@ Public Class FileProjectEditTests
         Dim LV = CType(Glied(P, "ListView"), ListView)
         IO.Directory.CreateDirectory(Ordner)
         AlleSchliessen(F)
-        Antworten(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
         Assert.Equal(" ", P.AktuellesProjekt)
         Dim A = Datei("p1.bas", Kopf & "Event:" & vbCrLf)
         Dim B = Datei("p2.inc", Kopf & "Dim y As Long" & vbCrLf)
@@ -177,7 +149,7 @@ Public Class FileProjectEditTests
         Assert.True(P.ProjektWurdeGeaendert)
         ' Save of the untitled project asks for a name
         Dim Tbp = IO.Path.Combine(Ordner, "proj.tbp")
-        Antworten(Sub() F.SaveProjectToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp))
+        IdeStartTests.MitDialogen(Sub() F.SaveProjectToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp))
         Assert.StartsWith("TiCoBasic Project File 1002000", IO.File.ReadAllText(Tbp))
         Assert.False(P.ProjektWurdeGeaendert)
         ' Remove the second entry from the Project window's context menu
@@ -186,7 +158,7 @@ Public Class FileProjectEditTests
         Assert.Equal(1, LV.Items.Count)
         ' Save As, then Save All Files of Project saves the changed file and the project
         Dim Tbp2 = IO.Path.Combine(Ordner, "proj2.tbp")
-        Antworten(Sub() F.SaveProjectAsToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp2))
+        IdeStartTests.MitDialogen(Sub() F.SaveProjectAsToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp2))
         Assert.Equal(Tbp2, CStr(F.RecentProjectsToolStripMenuItem.DropDownItems(0).Tag))
         Offen(F, "p1.bas").SyntaxEdit.Lines.Add("  Par_5 = 5")
         F.SaveAllFilesOfProjectToolStripMenuItem.PerformClick()
@@ -196,7 +168,7 @@ Public Class FileProjectEditTests
         F.CloseProjectToolStripMenuItem.PerformClick()
         Assert.Equal("", P.AktuellesProjekt)
         Assert.Null(Offen(F, "p1.bas"))
-        Antworten(Sub() F.OpenProjectToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp2))
+        IdeStartTests.MitDialogen(Sub() F.OpenProjectToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp2))
         Assert.Equal(Tbp2, P.AktuellesProjekt)
         Assert.Equal("p1.bas", LV.Items(0).Text)
         Assert.NotNull(Offen(F, "p1.bas"))
@@ -204,7 +176,7 @@ Public Class FileProjectEditTests
         F.CloseProjectToolStripMenuItem.PerformClick()
         F.RecentProjectsToolStripMenuItem.DropDownItems(0).PerformClick()
         Assert.Equal(Tbp2, P.AktuellesProjekt)
-        Antworten(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
         AlleSchliessen(F, True)
     End Sub
 
@@ -216,7 +188,7 @@ Public Class FileProjectEditTests
         Dim Menue = P.ContextMenuProject.Items
         IO.Directory.CreateDirectory(Ordner)
         AlleSchliessen(F)
-        Antworten(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
         Dim A = Datei("c1.bas", Kopf & "Event:" & vbCrLf)
         Dim B = Datei("c2.inc", Kopf & "Dim z As Long" & vbCrLf)
         Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(A)
@@ -225,7 +197,7 @@ Public Class FileProjectEditTests
         Menue("AddOpenFilesToProjectToolStripMenuItem").PerformClick()
         Assert.Equal(2, LV.Items.Count)
         ' Open on a selected entry, and a double click on it, open its closed file
-        Antworten(Sub() Offen(F, "c1.bas").Close(), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() Offen(F, "c1.bas").Close(), Function(D) DialogResult.No)
         LV.Items(0).Selected = True
         Menue("OpenToolStripMenuItem").PerformClick()
         Assert.NotNull(Offen(F, "c1.bas"))
@@ -236,21 +208,21 @@ Public Class FileProjectEditTests
         ' Save All Files of Project: the changed file is saved, the untitled project asks for its name
         Offen(F, "c1.bas").SyntaxEdit.Lines.Add("  Par_6 = 6")
         Dim Tbp = IO.Path.Combine(Ordner, "ctx.tbp")
-        Antworten(Sub() Menue("SaveAllFilesOfProjectToolStripMenuItem").PerformClick(), Function(D) Waehlen(D, Tbp))
+        IdeStartTests.MitDialogen(Sub() Menue("SaveAllFilesOfProjectToolStripMenuItem").PerformClick(), Function(D) Waehlen(D, Tbp))
         Assert.Contains("Par_6", IO.File.ReadAllText(A))
         Assert.Equal(2, CInt(IO.File.ReadAllLines(Tbp)(1)))
         ' "Save changed project?" answered Yes saves it, on New Project and on opening a project
         LV.SelectedItems.Clear()
         LV.Items(1).Selected = True
         Menue("RemoveFromProjectToolStripMenuItem").PerformClick()
-        Antworten(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.Yes)
+        IdeStartTests.MitDialogen(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.Yes)
         Assert.Equal(1, CInt(IO.File.ReadAllLines(Tbp)(1)))
-        Antworten(Sub() Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(Tbp), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(Tbp), Function(D) DialogResult.No)
         Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(B)
         F.AddToToolStripMenuItem.PerformClick()
-        Antworten(Sub() Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(Tbp), Function(D) DialogResult.Yes)
+        IdeStartTests.MitDialogen(Sub() Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(Tbp), Function(D) DialogResult.Yes)
         Assert.Equal(2, CInt(IO.File.ReadAllLines(Tbp)(1)))
-        Antworten(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
+        IdeStartTests.MitDialogen(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
         AlleSchliessen(F, True)
     End Sub
 
@@ -259,7 +231,7 @@ Public Class FileProjectEditTests
         Dim F = Hauptform()
         IO.Directory.CreateDirectory(Ordner)
         AlleSchliessen(F)
-        Dim A = Datei("e1.bas", Kopf & "Function F1(x) As Long" & vbCrLf & "  F1 = x" & vbCrLf & "EndFunction" & vbCrLf & "Event:" & vbCrLf & "  If Par_1 > 1 Then" & vbCrLf & "    Par_2 = 2" & vbCrLf & "  EndIf" & vbCrLf)
+        Dim A = Datei("e1.bas", Kopf & "Function F1(x) As Long" & vbCrLf & "F1 = x" & vbCrLf & "EndFunction" & vbCrLf & "Event:" & vbCrLf & "  If Par_1 > 1 Then" & vbCrLf & "    Par_2 = 2" & vbCrLf & "  EndIf" & vbCrLf)
         Dim B = Datei("e2.bas", Kopf & "Event:" & vbCrLf & "  Par_3 = 3" & vbCrLf)
         Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(A)
         Dim E1 = Aktiv(F), S1 = E1.SyntaxEdit
@@ -283,16 +255,17 @@ Public Class FileProjectEditTests
         F.ToolStripButtonPrevBookmark.PerformClick()
         Assert.Same(E1, Aktiv(F))
         Assert.Equal(5, S1.Position.Y)
-        Antworten(Sub() F.ToolStripButtonDeleteAllBookmarks.PerformClick(), Function(D) DialogResult.Yes)
+        IdeStartTests.MitDialogen(Sub() F.ToolStripButtonDeleteAllBookmarks.PerformClick(), Function(D) DialogResult.Yes)
         Assert.Equal(0, S1.Source.BookMarks.Count + S2.Source.BookMarks.Count)
-        ' comment (menu) and uncomment (toolbar) the caret line; undo and redo
+        ' comment (menu) the caret line, which also indents "F1 = x": undone in one step (menu), redone (toolbar); uncomment (toolbar)
+        Dim Ungeaendert = S1.Text
         F.CommentBlockToolStripMenuItem.PerformClick()
         Assert.Equal("    'Par_2 = 2", S1.Lines(5))
-        F.ToolStripButtonUncomment.PerformClick()
-        Assert.Equal("    Par_2 = 2", S1.Lines(5))
         F.UndoToolStripMenuItem.PerformClick()
-        Assert.NotEqual("    Par_2 = 2", S1.Lines(5))
+        Assert.Equal(Ungeaendert, S1.Text)
         F.ToolStripButtonRedo.PerformClick()
+        Assert.Equal("    'Par_2 = 2", S1.Lines(5))
+        F.ToolStripButtonUncomment.PerformClick()
         Assert.Equal("    Par_2 = 2", S1.Lines(5))
         ' indent and outdent from the editor's context menu
         S1.Selection.SelectLine()
@@ -327,6 +300,16 @@ Public Class FileProjectEditTests
         AutoIndent.Checked = Vorher(0)
         Abschnitte.Checked = Vorher(1)
         AlleSchliessen(F, True)
+    End Sub
+
+    <Fact>
+    Public Sub PrintAndPrinterSetupWithoutAPrinter()
+        Dim F = Hauptform()
+        ' the print dialog answered OK, then the page setup: each says so
+        Dim Gesehen = IdeStartTests.MitDialogen(Sub() F.PrintToolStripMenuItem.PerformClick(), Function(D) DialogResult.OK)
+        Gesehen.AddRange(IdeStartTests.MitDialogen(Sub() F.PrintSetupToolStripMenuItem.PerformClick()))
+        Assert.StartsWith("DialogForm: Printer", Gesehen(0))
+        Assert.Equal({"No printers are installed.", "No printers are installed."}, Gesehen.Skip(1))
     End Sub
 
     <Fact>

@@ -48,6 +48,20 @@ Public Class HelpTests
     End Sub
 
     <Fact>
+    Public Sub ContentsIndexAndInstructionListsOpenTheirPages()
+        Dim F = Hauptform()
+        Dim Zeilen = Hilfeaufrufe(Sub()
+                                      For Each Punkt In {F.ContentsToolStripMenuItem, F.IndexToolStripMenuItem, F.InstructionAlphabetToolStripMenuItem, F.InstructionByTopicToolStripMenuItem, F.ModulListToolStripMenuItem}
+                                          Punkt.PerformClick()
+                                      Next
+                                  End Sub)
+        Dim Seite = "hhctrl: HH_DISPLAY_TOPIC file=""" & Hilfedatei & """ page=""/TiCoBasic_Pro-{0}_eng.htm"" window=INSTLST"
+        Assert.Equal(New String() {
+            "hhctrl: HH_DISPLAY_TOC file=""" & Hilfedatei & """", "hhctrl: HH_DISPLAY_INDEX file=""" & Hilfedatei & """",
+            String.Format(Seite, "Alpha"), String.Format(Seite, "Thema"), String.Format(Seite, "ModulUebers")}, Zeilen)
+    End Sub
+
+    <Fact>
     Public Sub F1InTheParametersWindowAsksItsTopicId()
         Hauptform()
         ' F1 in the grid, handed to the message filters as Mono's message loop hands each key

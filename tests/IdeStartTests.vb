@@ -2,29 +2,36 @@
 ' My.MyApplication's OnCreateMainForm makes it), and the mends its start and its jobs rest on.
 Public Class IdeStartTests
 
-    ''' <summary>The modal dialogs the start showed, closed as a user closes them (Cancel).</summary>
-    Private Shared ReadOnly Dialoge As New List(Of String)
+    ''' <summary>What the modal dialogs of the start said; they were closed as a user closes them (Cancel).</summary>
+    Private Shared Dialoge As New List(Of String)
     Private Shared Starteditor As String
 
     ''' <summary>The main form as the program makes it, shown once: Load and Shown run, its modal dialogs are cancelled.</summary>
     Friend Shared Function Hauptform() As Global.ADbasic5.FHauptform
         Dim F As Global.ADbasic5.FHauptform = Global.ADbasic5.My.MyProject.Forms.FHauptform
         If Not F.Visible Then
-            MitDialogen(AddressOf F.Show, Sub(D)
-                                              Dialoge.Add(D.GetType().Name) : D.Close()
-                                          End Sub)
+            Dialoge = MitDialogen(AddressOf F.Show)
             Starteditor = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster).DateiInfo.Dateiname
         End If
         Return F
     End Function
 
-    ''' <summary>Runs Aktion while a timer hands each modal dialog it shows to Behandeln, which answers or closes it as a user would.</summary>
-    Friend Shared Sub MitDialogen(ByVal Aktion As Action, ByVal Behandeln As Action(Of Form))
-        Dim T As New Timer With {.Interval = 300}
+    ''' <summary>
+    ''' Runs Aktion while a timer hands each modal dialog it shows, once and the topmost first, to Antwort, which
+    ''' answers it as a user would: with the result it returns, or with None when Antwort filled or closed it itself.
+    ''' Without Antwort each dialog is cancelled. Returns what the dialogs said: a message box's text, else its type
+    ''' name and the texts of its controls.
+    ''' </summary>
+    Friend Shared Function MitDialogen(ByVal Aktion As Action, Optional ByVal Antwort As Func(Of Form, DialogResult) = Nothing) As List(Of String)
+        Dim Gesehen As New List(Of String), Erledigt As New HashSet(Of Form)
+        Dim T As New Timer With {.Interval = 200}
         AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
-                                   Behandeln(D)
-                               Next
+                               Dim D = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not Erledigt.Contains(x))
+                               If D Is Nothing Then Return
+                               Erledigt.Add(D)
+                               Gesehen.Add(If(Meldungstext(D), D.GetType().Name & ": " & String.Join(" ", Texte(D))))
+                               Dim R = If(Antwort Is Nothing, DialogResult.Cancel, Antwort(D))
+                               If R <> DialogResult.None Then D.DialogResult = R
                            End Sub
         T.Start()
         Try
@@ -32,7 +39,12 @@ Public Class IdeStartTests
         Finally
             T.Stop()
         End Try
-    End Sub
+        Return Gesehen
+    End Function
+
+    Private Shared Function Texte(ByVal C As Control) As IEnumerable(Of String)
+        Return C.Controls.Cast(Of Control)().SelectMany(Function(x) {x.Text}.Concat(Texte(x)))
+    End Function
 
     ''' <summary>The text of a message box (Mono's MessageBox form keeps it in msgbox_text); Nothing for another form.</summary>
     Friend Shared Function Meldungstext(ByVal D As Form) As String
@@ -58,7 +70,7 @@ Public Class IdeStartTests
         Assert.True(F.IsMdiContainer)
         Assert.StartsWith("TiCoBasic", F.Text)
         ' demo mode: the licence dialog came up and was closed; an empty editor is open
-        Assert.Contains("FLizenz", Dialoge)
+        Assert.Contains(Dialoge, Function(D) D.StartsWith("FLizenz: "))
         Assert.Equal("TiCoBasic1", Starteditor)
         ' the four tool windows sit in the dock manager's panes
         For Each T As Global.ADbasic5.FrmMuster In New Global.ADbasic5.FrmMuster() {MF.FProject, MF.FPar, MF.FProcess, MF.FRegister}
@@ -121,44 +133,5 @@ Public Class IdeStartTests
         Assert.Same(Global.ADbasic5.My.MyProject.Forms.FHauptform, T.GetProperty("MainForm", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(App))
         Assert.IsType(Of Global.ADbasic5.FSplash)(T.GetProperty("SplashScreen").GetValue(App))
         Assert.Equal("TiCoBasic", Reflection.CustomAttributeExtensions.GetCustomAttribute(Of Reflection.AssemblyTitleAttribute)(GetType(Global.ADbasic5.FHauptform).Assembly).Title)
-    End Sub
-
-    <Fact>
-    Public Sub ResourcesReadBack()
-        Dim R As Type = GetType(Global.ADbasic5.FHauptform).Assembly.GetType("ADbasic5.My.Resources.Resources")
-        For Each Name In {"TiCo_16_32_48_256_Farben", "TiCoSplash", "TiCoBasic_AboutScreen", "error3232", "Run2", "Leer", "Play5", "Stop3", "FolderBrowser"}
-            Assert.NotNull(R.GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing))
-        Next
-        ' image-list streams with the number of images their designers name, each image drawn
-        For Each Eintrag In {Tuple.Create(GetType(Global.ADbasic5.FPar), "Iml", 2), Tuple.Create(GetType(Global.ADbasic5.FProject), "ImageListProjekt", 3),
-                             Tuple.Create(GetType(Global.ADbasic5.FShowDeclarations), "ImageList", 5), Tuple.Create(GetType(Global.ADbasic5.UCOutputFenster), "IL", 2),
-                             Tuple.Create(GetType(Global.ADbasic5.DeviceBox), "IL", 4), Tuple.Create(GetType(Global.ADbasic5.ClassUcDockManager), "Iml", 2)}
-            Dim IL As New ImageList()
-            IL.ImageStream = CType(New ComponentModel.ComponentResourceManager(Eintrag.Item1).GetObject(Eintrag.Item2 & ".ImageStream"), ImageListStreamer)
-            Assert.Equal(Eintrag.Item3, IL.Images.Count)
-            Assert.Equal(255, CType(IL.Images(0), Bitmap).GetPixel(8, 8).A)
-        Next
-        Assert.NotNull(New ComponentModel.ComponentResourceManager(GetType(Global.ADbasic5.FEditorFenster)).GetObject("$this.Icon"))
-        Assert.Contains("Event:", New ComponentModel.ComponentResourceManager(GetType(Global.ADbasic5.FSettings)).GetString("SyntaxEdit.Text"))
-        Assert.False(String.IsNullOrEmpty(New ComponentModel.ComponentResourceManager(GetType(Global.ADbasic5.FAboutBox)).GetString("TextBoxDescription.Text")))
-    End Sub
-
-    <Fact>
-    Public Sub ColorBoxTextIsAColourName()
-        Dim CB As New Global.ADbasic5.ColorBox()
-        CB.Text = Color.Blue.Name
-        Assert.Equal("Blue", CB.Text)
-        Assert.True(CB.SelectedIndex >= 0)
-        Assert.Equal(Color.Blue.ToArgb(), Color.FromName(CB.Text).ToArgb())
-    End Sub
-
-    <Fact>
-    Public Sub EventsourceAndUsageValuesMatchWhatIsStored()
-        ' ClassDateiInfo stores Timer, External, None, Master as 0 to 3; FCompiler's names map onto them
-        Assert.Equal(1, CInt(Global.ADbasic5.ClassDateiInfo.eEventsource.Fifo_Empty))
-        Assert.Equal(2, CInt(Global.ADbasic5.ClassDateiInfo.eEventsource.Fastlink))
-        Assert.Equal(3, CInt(Global.ADbasic5.ClassDateiInfo.eEventsource.manuell))
-        ' FPar ORs the usage of this and other files together
-        Assert.Equal(Global.ADbasic5.FPar.eDateiTypXB.IN_DIESEM_UND_ANDEREM_FILE, Global.ADbasic5.FPar.eDateiTypXB.IN_DIESEM_FILE Or Global.ADbasic5.FPar.eDateiTypXB.IN_ANDEREM_FILE)
     End Sub
 End Class

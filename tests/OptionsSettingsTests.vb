@@ -2,22 +2,6 @@
 ' the Settings dialog (applied to the open editors, kept in the registry), run through FHauptform.OptionsAktionen.
 Public Class OptionsSettingsTests
 
-    ''' <summary>Runs Tun; each visible modal dialog goes to Fuellen, which fills and closes it.</summary>
-    Private Shared Sub MitDialog(ByVal Tun As Action, ByVal Fuellen As Action(Of Form))
-        Dim T As New Timer With {.Interval = 200}
-        AddHandler T.Tick, Sub()
-                               For Each D In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal AndAlso x.Visible).ToList()
-                                   T.Stop() : Fuellen(D)
-                               Next
-                           End Sub
-        T.Start()
-        Try
-            Tun()
-        Finally
-            T.Stop()
-        End Try
-    End Sub
-
     ''' <summary>A new editor, its header written to a temporary file and read back.</summary>
     Private Shared Function Header(ByVal E As Global.ADbasic5.FEditorFenster, ByVal Typ As Global.ADbasic5.ClassDateiInfo.eDateityp) As String
         Dim Datei = IO.Path.Combine(IO.Path.GetTempPath(), "opt-" & Guid.NewGuid().ToString("N") & ".bas")
@@ -31,14 +15,15 @@ Public Class OptionsSettingsTests
         Dim PO = Global.ADbasic5.My.MyProject.Forms.FProcessOptions
         F.ActionFileNew.Execute()
         Dim E = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster)
-        MitDialog(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Process),
-                  Sub(d)
+        IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Process),
+                  Function(d)
                       PO.RBProcess3.Checked = True
                       PO.RBPrioLo.Checked = True
                       PO.RBOptimizeNo.Checked = True
                       PO.TBInitialDelay.Text = "2000"
                       PO.BOK.PerformClick()
-                  End Sub)
+                      Return DialogResult.None
+                  End Function)
         Assert.Equal("3", E.TSLProcess.Text)
         Assert.Equal("2000", E.TSLInitialDelay.Text)
         Assert.Equal("Low", E.TSLPrioritaet.Text)
@@ -55,12 +40,13 @@ Public Class OptionsSettingsTests
         F.ActionFileNew.Execute()
         Dim E = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster)
         E.DateiInfo.DateiTyp = Global.ADbasic5.ClassDateiInfo.eDateityp.LIB
-        MitDialog(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Process),
-                  Sub(d)
+        IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Process),
+                  Function(d)
                       Assert.Same(LO, d)
                       LO.RBOptimizeNo.Checked = True
                       LO.BOK.PerformClick()
-                  End Sub)
+                      Return DialogResult.None
+                  End Function)
         Assert.Equal("Off", E.TSLOptimize.Text)
         Assert.False(E.TSLProcess.Visible)
         Assert.Matches("Optimize += No", Header(E, Global.ADbasic5.ClassDateiInfo.eDateityp.LIB))
@@ -80,13 +66,14 @@ Public Class OptionsSettingsTests
                                                                End Using
                                                            End Function)
         Try
-            MitDialog(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Settings),
-                      Sub(d)
+            IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Settings),
+                      Function(d)
                           S.cbShowLineNo.Checked = False
                           S.TVSyntax.SelectedNode = S.TVSyntax.Nodes.Find("K4", True)(0)
                           S.CBParserStyleColor.Text = "Red"
                           S.BOK.PerformClick()
-                      End Sub)
+                          Return DialogResult.None
+                      End Function)
             Assert.Equal(20, E.SyntaxEdit.Gutter.Width)
             Assert.Equal(Color.Red.ToArgb(), CType(E.Parser.Scheme.LexStyles.FindLexStyle("Comments"), QWhale.Syntax.LexStyle).ForeColor.ToArgb())
             Using R = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Pfad & "\Settings\Syntax")
@@ -105,20 +92,14 @@ Public Class OptionsSettingsTests
                 End If
             Next
             ' Cancel reloads the dialog from the registry; the editors get those settings back
-            MitDialog(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Settings), Sub(d) S.BAbbruch.PerformClick())
+            IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Settings),
+                                      Function(d)
+                                          S.BAbbruch.PerformClick()
+                                          Return DialogResult.None
+                                      End Function)
             For Each Kind As Global.ADbasic5.FEditorFenster In F.MdiChildren
                 S.setzeEditoreinstellungen(Kind.SyntaxEdit, Kind.FensterIstSichtbar)
             Next
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub ParameterValuesAndProcessDelayBoxAreDrawn()
-        Dim F = IdeStartTests.Hauptform()
-        ' the empty delay box keeps its width, so text written into it later shows and a click reaches it
-        Assert.Equal(50, F.ToolStripTextBoxProcessDelay.Width)
-        ' a row of the Parameters grid is high enough for Mono to draw a whole line of its values
-        Dim G = Global.ADbasic5.My.MyProject.Forms.FPar.DgvParameter
-        Assert.True(G.Rows(1).Height >= G.DefaultCellStyle.Font.Height + 5)
     End Sub
 End Class

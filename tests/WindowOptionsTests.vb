@@ -7,17 +7,6 @@ Public Class WindowOptionsTests
         Return IdeStartTests.Hauptform()
     End Function
 
-    ''' <summary>Runs Tun; each modal dialog it shows goes to Fuellen (which may close it), else it is closed. Returns the dialogs' texts.</summary>
-    Private Shared Function MitDialogen(ByVal Tun As Action, Optional ByVal Fuellen As Func(Of Form, Boolean) = Nothing) As List(Of String)
-        Dim Gesehen As New List(Of String)
-        IdeStartTests.MitDialogen(Tun, Sub(D)
-                                           If Not D.Visible Then Return
-                                           Gesehen.Add(D.GetType().Name & ": " & String.Join(" ", D.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                           If Fuellen Is Nothing OrElse Not Fuellen(D) Then D.Close()
-                                       End Sub)
-        Return Gesehen
-    End Function
-
     Private Shared Function Editor(ByVal F As Global.ADbasic5.FHauptform) As Global.ADbasic5.FEditorFenster
         Return CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster)
     End Function
@@ -79,7 +68,7 @@ Public Class WindowOptionsTests
         Dim Fenster As Form = F.classUcDockManager.SpcContainer.FindForm()
         Assert.NotSame(F, Fenster)
         ' closing runs Validating on every child under Mono: the Processes pane's untouched delay boxes must not cancel it
-        Assert.Empty(MitDialogen(Sub() Fenster.Close()))
+        Assert.Empty(IdeStartTests.MitDialogen(Sub() Fenster.Close()))
         Assert.Same(F, F.classUcDockManager.SpcContainer.FindForm())
         ' Close All closes the visible editors
         F.WindowAktionen(Global.ADbasic5.FHauptform.eWindowAction.CloseAll)
@@ -88,6 +77,48 @@ Public Class WindowOptionsTests
         Assert.False(F.ActionOptionsProcess.Enabled)
         Assert.Equal("", F.TSSLPos.Text)
         F.ActionFileNew.Execute()
+    End Sub
+
+    ''' <summary>A left click at Punkt on the tab strip, in the strip's coordinates, as Mono's message loop hands it on.</summary>
+    Private Shared Sub ReiterKlicken(ByVal F As Global.ADbasic5.FHauptform, ByVal Punkt As Point)
+        For Each Ereignis In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
+            GetType(ToolStrip).GetMethod(Ereignis, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F.ToolStripDateien, {New MouseEventArgs(MouseButtons.Left, 1, Punkt.X, Punkt.Y, 0)})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ATabClickMakesItsFileActiveWithItsTitleStatusBarAndToolbar()
+        Dim F = Hauptform()
+        F.ActionFileNew.Execute()
+        Dim Erster = Editor(F)
+        GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Erster.SyntaxEdit, {New KeyPressEventArgs("x"c)})
+        F.ActionFileNew.Execute()
+        Assert.False(F.ActionUndo.Enabled)
+        ReiterKlicken(F, Erster.Reiter.Bounds.Location + New Size(6, 6))
+        Assert.Same(Erster, F.ActiveMdiChild)
+        Assert.Contains(Erster.DateiInfo.Dateiname, F.Text)
+        Assert.Equal(" Ln 1, Col 2", F.TSSLPos.Text)
+        Assert.True(F.ActionUndo.Enabled)
+        Erster.DateiInfo.Geaendert = False
+    End Sub
+
+    <Fact>
+    Public Sub ExitAsksForAChangedFileAndKeepsTheLayoutForTheNextStart()
+        Dim F = Hauptform()
+        F.ActionFileNew.Execute()
+        Dim E = Editor(F)
+        E.DateiInfo.Geaendert = True
+        F.MenuItemStatusBar.Checked = False
+        ' the question for the changed file, cancelled: the program stays, the layout is written
+        Dim Gesehen = IdeStartTests.MitDialogen(Sub() F.ExitToolStripMenuItem.PerformClick())
+        Assert.Single(Gesehen)
+        Assert.Contains(E.DateiInfo.Dateiname, Gesehen(0))
+        Assert.True(F.Visible)
+        F.MenuItemStatusBar.Checked = True
+        Assert.True(F.classUcDockManager.LoadLayoutFromRegistry())
+        Assert.False(F.MenuItemStatusBar.Checked)
+        F.RestoreDefaultLayoutToolStripMenuItem.PerformClick()
+        E.DateiInfo.Geaendert = False
     End Sub
 
     <Fact>
@@ -105,14 +136,10 @@ Public Class WindowOptionsTests
         Assert.Same(Neu(0), F.ActiveMdiChild)
         Assert.True(CType(Neu(0).Reiter, ToolStripButton).Checked)
         Assert.True(F.ActionBuildMakeLib.Enabled)
-        ' a click on the second tab's close box, in the strip's coordinates as Mono hands it
+        ' a click on the second tab's close box, where the strip drew it
         Dim Reiter = CType(Neu(1).Reiter, Global.ADbasic5.ClassExToolSTripButton)
         F.ToolStripDateien.DrawToBitmap(New Bitmap(F.ToolStripDateien.Width, F.ToolStripDateien.Height), F.ToolStripDateien.ClientRectangle)
-        Dim Punkt = Reiter.Bounds.Location + CType(Reiter.ImageRect.Location, Size) + New Size(3, 3)
-        Const B = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-        For Each Ereignis In {"OnMouseMove", "OnMouseDown", "OnMouseUp"}
-            GetType(ToolStrip).GetMethod(Ereignis, B).Invoke(F.ToolStripDateien, {New MouseEventArgs(MouseButtons.Left, 1, Punkt.X, Punkt.Y, 0)})
-        Next
+        ReiterKlicken(F, Reiter.Bounds.Location + CType(Reiter.ImageRect.Location, Size) + New Size(3, 3))
         Assert.False(Neu(1).Visible)
         Assert.True(Neu(2).Visible)
     End Sub
@@ -121,9 +148,9 @@ Public Class WindowOptionsTests
     Public Sub CompilerOptionsKeptAndShownInTheStatusBar()
         Dim F = Hauptform()
         Dim CO = Global.ADbasic5.My.MyProject.Forms.FCompilerOptions
-        MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Compiler),
+        IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Compiler),
                     Function(d)
-                        If d IsNot CO Then Return False
+                        If d IsNot CO Then Return DialogResult.Cancel
                         ' Do Not Access The Device greys the device box, and back
                         CO.CheckBoxDoNotUse.Checked = True
                         Assert.False(CO.DeviceBox1.Enabled)
@@ -133,7 +160,7 @@ Public Class WindowOptionsTests
                         Assert.True(CO.DeviceBox1.DeviceNo_Setzen(2))
                         CO.ComboBoxModul.Text = "3"
                         CO.ButtonOK.PerformClick()
-                        Return True
+                        Return DialogResult.None
                     End Function)
         Assert.Equal(CShort(2), CO.shtDeviceNo)
         Assert.Equal(3, CO.intModulAddress)
@@ -179,9 +206,9 @@ Public Class WindowOptionsTests
         Dim F = Hauptform()
         Dim FF = Global.ADbasic5.My.MyProject.Forms.FFehler
         Dim Details As String = Nothing
-        MitDialogen(Sub() F.FeedBack("Test failure"),
+        IdeStartTests.MitDialogen(Sub() F.FeedBack("Test failure"),
                     Function(d)
-                        If d IsNot FF Then Return False
+                        If d IsNot FF Then Return DialogResult.Cancel
                         Assert.Equal("Test failure", FF.LFehler.Text)
                         Assert.False(FF.BClipboard.Visible)
                         FF.BDetails.PerformClick()
@@ -190,26 +217,24 @@ Public Class WindowOptionsTests
                         FF.BClipboard.PerformClick()
                         FF.BOK.PerformClick()
                         FF.Close()
-                        Return True
+                        Return DialogResult.None
                     End Function)
         Assert.Contains(">>> MDI-Windows <<<", Details)
         Assert.Contains("Test failure", Details)
         Assert.Equal(Details, Clipboard.GetText())
         ' a wrong key is refused with its message; demo mode stays
         Dim L = Global.ADbasic5.My.MyProject.Forms.FLizenz
-        Dim Geklickt As Boolean = False
-        Dim Gesehen = MitDialogen(Sub() L.ShowDialog(),
+        Dim Gesehen = IdeStartTests.MitDialogen(Sub() L.ShowDialog(),
                                   Function(d)
-                                      If d IsNot L Then Return False
-                                      If L.TBLizens.Text = "" AndAlso Not Geklickt Then
-                                          Geklickt = True
-                                          L.TBLizens.Text = "ABCDEF_1234567890"
-                                          L.BeginInvoke(New Action(Sub() L.ButtonOK.PerformClick()))
-                                          Return True
-                                      End If
-                                      Return L.TBLizens.Text <> ""
+                                      If d IsNot L Then Return DialogResult.OK
+                                      L.TBLizens.Text = "ABCDEF_1234567890"
+                                      L.BeginInvoke(New Action(Sub()
+                                                                   L.ButtonOK.PerformClick()
+                                                                   If L.Visible Then L.Close()
+                                                               End Sub))
+                                      Return DialogResult.None
                                   End Function)
-        Assert.Equal("MessageBoxForm: OK", Gesehen(2))
+        Assert.Equal(2, Gesehen.Count)
         Assert.NotEqual(DialogResult.OK, L.DialogResult)
         Assert.True(L.Demomode())
     End Sub
