@@ -105,7 +105,7 @@ Public Class FileProjectEditTests
         ' Save: header with the process settings and the bookmark, the .BAK copy, the star gone
         Dim E = Offen(F, "open.bas")
         E.SyntaxEdit.Source.BookMarks.ToggleBookMark(New Point(0, 1), Integer.MaxValue)
-        E.SyntaxEdit.Lines.Add("  Par_3 = 3")
+        E.SyntaxEdit.Selection.ChangeBlock(Function(s) If(s = "", "  Par_3 = 3", s), True, True)
         Assert.True(E.DateiInfo.Geaendert)
         F.SaveToolStripMenuItem.PerformClick()
         Dim Inhalt = IO.File.ReadAllText(A).Replace(vbCr, "")
@@ -127,7 +127,7 @@ Public Class FileProjectEditTests
         Assert.Matches("' Lib_File +\= Yes", IO.File.ReadAllText(IO.Path.Combine(Ordner, "lib1.bas")))
         Assert.Equal("lib1.bas", E.DateiInfo.Dateiname)
         ' Close with its save prompt: Cancel keeps the window, No closes it and leaves the file
-        E.SyntaxEdit.Lines.Add("  Par_4 = 4")
+        E.SyntaxEdit.Selection.ChangeBlock(Function(s) If(s = "", "  Par_4 = 4", s), True, True)
         Assert.Contains("MessageBoxForm:", Antworten(Sub() F.CloseToolStripMenuItem.PerformClick(), Function(D) DialogResult.Cancel))
         Assert.Same(E, Offen(F, "lib1.bas"))
         Antworten(Sub() F.CloseToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
@@ -188,7 +188,7 @@ Public Class FileProjectEditTests
         Dim Tbp2 = IO.Path.Combine(Ordner, "proj2.tbp")
         Antworten(Sub() F.SaveProjectAsToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp2))
         Assert.Equal(Tbp2, CStr(F.RecentProjectsToolStripMenuItem.DropDownItems(0).Tag))
-        Offen(F, "p1.bas").SyntaxEdit.Lines.Add("  Par_5 = 5")
+        Offen(F, "p1.bas").SyntaxEdit.Selection.ChangeBlock(Function(s) If(s = "", "  Par_5 = 5", s), True, True)
         F.SaveAllFilesOfProjectToolStripMenuItem.PerformClick()
         Assert.Contains("Par_5", IO.File.ReadAllText(A))
         Assert.Equal(1, CInt(IO.File.ReadAllLines(Tbp2)(1)))
@@ -234,7 +234,7 @@ Public Class FileProjectEditTests
         GetType(Control).GetMethod("OnMouseDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(LV, New Object() {New MouseEventArgs(MouseButtons.Left, 2, 5, 5, 0)})
         Assert.NotNull(Offen(F, "c1.bas"))
         ' Save All Files of Project: the changed file is saved, the untitled project asks for its name
-        Offen(F, "c1.bas").SyntaxEdit.Lines.Add("  Par_6 = 6")
+        Offen(F, "c1.bas").SyntaxEdit.Selection.ChangeBlock(Function(s) If(s = "", "  Par_6 = 6", s), True, True)
         Dim Tbp = IO.Path.Combine(Ordner, "ctx.tbp")
         Antworten(Sub() Menue("SaveAllFilesOfProjectToolStripMenuItem").PerformClick(), Function(D) Waehlen(D, Tbp))
         Assert.Contains("Par_6", IO.File.ReadAllText(A))

@@ -176,8 +176,13 @@ Public Class ClassDateiInfo
     Private DelayText As String = "*" + vbTab + " Delay ="
     ' TImer, External, None, Master
     Enum eEventsource
-        Timer = 0 : External = 1 : None = 2 : Master = 3
-        Fifo_Empty = External : Fastlink = None : manuell = Master
+        Timer = 0
+        External = 1
+        None = 2
+        Master = 3
+        Fifo_Empty = External
+        Fastlink = None
+        manuell = Master
     End Enum
     Private pEventsource As Integer = 0
     Public Property Eventsource As Integer

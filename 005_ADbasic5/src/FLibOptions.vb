@@ -54,7 +54,7 @@ Public Class FLibOptions
     End Sub
 
     Private Sub FLibOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
-        FHauptform.FensterHilfe_Aufrufen(131178)
+        FHauptform.FensterHilfe_Aufrufen(AP.ADbasicHelp.CoLibOptopnen)
     End Sub
 
 

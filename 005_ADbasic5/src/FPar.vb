@@ -10,7 +10,10 @@ Public Class FPar
         FPAR
     End Enum
     Public Enum eDateiTypXB
-        NICHT_EINGEBUNDEN = 0 : IN_DIESEM_FILE = 1 : IN_ANDEREM_FILE = 2 : IN_DIESEM_UND_ANDEREM_FILE = 3
+        NICHT_EINGEBUNDEN = 0
+        IN_DIESEM_FILE = 1
+        IN_ANDEREM_FILE = 2
+        IN_DIESEM_UND_ANDEREM_FILE = 3
     End Enum
 
     Public Event Parameter_setzen(ByVal Wert As Object, ByVal index As Int16, ByVal typ As eParameterTyp)

@@ -440,3 +440,10 @@ Module ModulGlobal
 
 
 End Module
+
+Namespace AP
+   Module ADbasicHelp
+      ' Help topic id of the Lib options
+      Public Const CoLibOptopnen As Integer = 131178
+   End Module
+End Namespace

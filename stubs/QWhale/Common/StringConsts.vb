@@ -108,7 +108,6 @@ Namespace QWhale.Common
     Public Enum EditBorderStyle
         None
         FixedSingle
-        Fixed3D
     End Enum
 
 End Namespace

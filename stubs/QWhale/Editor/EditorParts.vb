@@ -103,12 +103,6 @@ Namespace QWhale.Editor
             Return Items.Count - 1
         End Function
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Items.Count
-            End Get
-        End Property
-
         Friend Function GetStyle(ByVal id As Integer) As LineStyleInfo
             If id < 0 OrElse id >= Items.Count Then Return Nothing
             Return Items(id)

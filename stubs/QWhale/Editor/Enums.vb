@@ -81,7 +81,6 @@ Namespace QWhale.Editor
 
     Public Enum DrawStage
         Before = 0
-        After = 1
     End Enum
 
     <Flags()> Public Enum DrawState

@@ -207,11 +207,6 @@ Namespace QWhale.Editor
             Return New Point(x, map(y))
         End Function
 
-        ''' <summary>Text position to display position.</summary>
-        Public Function PointToDisplayPoint(ByVal x As Integer, ByVal y As Integer) As Point
-            Return New Point(x, mOwner.Outlining.LineToDisplay(y))
-        End Function
-
         Public Function GetOutlineRanges(ByVal ranges As IList) As Integer Implements ICollapsable.GetOutlineRanges
             Return mOwner.Outlining.GetOutlineRanges(ranges)
         End Function

@@ -367,13 +367,6 @@ Namespace QWhale.Editor
             End Using
         End Sub
 
-        Public Sub SaveFile(ByVal fileName As String)
-            Using writer As New System.IO.StreamWriter(fileName, False, System.Text.Encoding.GetEncoding("iso-8859-1"))
-                SaveStream(writer)
-            End Using
-            Modified = False
-        End Sub
-
 #End Region
 
 #Region "Caret and words"

@@ -1,8 +1,8 @@
-' Stand-in for the editor component: the lines of a text source (IList(Of String), word breaking, tab settings).
+' Stand-in for the editor component: the lines of a text source (IEnumerable(Of String), word breaking, tab settings).
 Namespace QWhale.Editor
 
     Public Class TextLines
-        Implements IList(Of String), IWordBreak
+        Implements IEnumerable(Of String), IWordBreak
 
         Private ReadOnly mOwner As TextSource
         Friend ReadOnly Items As New List(Of String)
@@ -52,73 +52,22 @@ Namespace QWhale.Editor
             End Set
         End Property
 
-        Public ReadOnly Property Count() As Integer Implements ICollection(Of String).Count
+        Public ReadOnly Property Count() As Integer
             Get
                 Return Items.Count
             End Get
         End Property
 
-        Default Public Property Item(ByVal index As Integer) As String Implements IList(Of String).Item
+        Default Public ReadOnly Property Item(ByVal index As Integer) As String
             Get
                 Return Items(index)
             End Get
-            Set(ByVal value As String)
-                mOwner.ReplaceText(New Point(0, index), New Point(Items(index).Length, index), value)
-            End Set
         End Property
 
         ''' <summary>Removes all text (one empty line stays), with marks and undo.</summary>
-        Public Sub Clear() Implements ICollection(Of String).Clear
+        Public Sub Clear()
             mOwner.SetText("")
         End Sub
-
-        Public Sub Add(ByVal item As String) Implements ICollection(Of String).Add
-            Insert(Items.Count, item)
-        End Sub
-
-        Public Sub Insert(ByVal index As Integer, ByVal item As String) Implements IList(Of String).Insert
-            If index >= Items.Count Then
-                Dim last As Integer = Items.Count - 1
-                mOwner.InsertText(New Point(Items(last).Length, last), ControlChars.CrLf & item)
-            Else
-                mOwner.InsertText(New Point(0, index), item & ControlChars.CrLf)
-            End If
-        End Sub
-
-        Public Sub RemoveAt(ByVal index As Integer) Implements IList(Of String).RemoveAt
-            If Items.Count = 1 Then
-                Item(0) = ""
-            ElseIf index < Items.Count - 1 Then
-                mOwner.DeleteText(New Point(0, index), New Point(0, index + 1))
-            Else
-                mOwner.DeleteText(New Point(Items(index - 1).Length, index - 1), New Point(Items(index).Length, index))
-            End If
-        End Sub
-
-        Public Function Remove(ByVal item As String) As Boolean Implements ICollection(Of String).Remove
-            Dim i As Integer = Items.IndexOf(item)
-            If i < 0 Then Return False
-            RemoveAt(i)
-            Return True
-        End Function
-
-        Public Function IndexOf(ByVal item As String) As Integer Implements IList(Of String).IndexOf
-            Return Items.IndexOf(item)
-        End Function
-
-        Public Function Contains(ByVal item As String) As Boolean Implements ICollection(Of String).Contains
-            Return Items.Contains(item)
-        End Function
-
-        Public Sub CopyTo(ByVal array() As String, ByVal arrayIndex As Integer) Implements ICollection(Of String).CopyTo
-            Items.CopyTo(array, arrayIndex)
-        End Sub
-
-        Public ReadOnly Property IsReadOnly() As Boolean Implements ICollection(Of String).IsReadOnly
-            Get
-                Return False
-            End Get
-        End Property
 
         Public Function GetEnumerator() As IEnumerator(Of String) Implements IEnumerable(Of String).GetEnumerator
             Return Items.GetEnumerator()

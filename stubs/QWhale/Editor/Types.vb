@@ -73,12 +73,6 @@ Namespace QWhale.Editor
             End Set
         End Property
 
-        Public ReadOnly Property [Char]() As Integer
-            Get
-                Return mChar
-            End Get
-        End Property
-
         Public ReadOnly Property Position() As Point
             Get
                 Return New Point(mChar, mLine)

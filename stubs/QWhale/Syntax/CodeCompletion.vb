@@ -90,12 +90,7 @@ Namespace QWhale.Syntax.Parsers
     Public Class ReflectionRepository
         Implements QWhale.Syntax.ICodeCompletionRepository
 
-        Public ReadOnly Property CaseSensitive As Boolean
-        Public ReadOnly Property SyntaxTree As QWhale.Syntax.AbstractSyntaxTree.SyntaxTree
-
         Public Sub New(ByVal caseSensitive As Boolean, ByVal tree As QWhale.Syntax.AbstractSyntaxTree.SyntaxTree)
-            Me.CaseSensitive = caseSensitive
-            SyntaxTree = tree
         End Sub
     End Class
 End Namespace

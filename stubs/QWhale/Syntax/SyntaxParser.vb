@@ -29,7 +29,7 @@ Namespace QWhale.Syntax
 
         Public ReadOnly Property Scheme As New LexScheme
         Public Property Options As SyntaxOptions
-        Public Property Strings As IList(Of String)
+        Public Property Strings As QWhale.Editor.TextLines
         Public Property CodeCompletionChars As Char() = New Char() {}
         Public Property CodeCompletionStopChars As Char() = New Char() {}
         Public Property AutoIndentChars As Char() = New Char() {}
