@@ -47,7 +47,7 @@ Public Class IdeStartTests
     End Function
 
     ''' <summary>The text of a message box (Mono's MessageBox form keeps it in msgbox_text); Nothing for another form.</summary>
-    Friend Shared Function Meldungstext(ByVal D As Form) As String
+    Private Shared Function Meldungstext(ByVal D As Form) As String
         Dim Feld = D.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Return If(Feld Is Nothing, Nothing, CStr(Feld.GetValue(D)))
     End Function
