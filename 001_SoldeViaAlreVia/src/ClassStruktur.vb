@@ -601,7 +601,7 @@ Public Class ClassStruktur
             ' A value ending in "INFO", in any case, is stored without those four letters and
             ' marks a library info file. For example, "test.info" becomes "test." with
             ' istLibInfo True.
-            Dim i As Integer = Value.ToUpper.IndexOf("INFO")
+            Dim i As Integer = Value.ToUpper.LastIndexOf("INFO")
             If i >= 0 AndAlso i = Value.Length - 4 Then
                 _Filename = Value.Substring(0, Value.Length - 4)
                 istLibInfo = True
