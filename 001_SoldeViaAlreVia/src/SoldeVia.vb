@@ -586,7 +586,7 @@ Public Class SoldeVia
 
                 KommentarPosition = source.IndexOf("'"c)
                 If KommentarPosition > currentPos Then
-                    currentPos = KommentarPosition - 1
+                    currentPos = KommentarPosition
                 Else
                     currentPos = source.Length
                 End If
@@ -850,11 +850,12 @@ Public Class SoldeVia
     ''' Walks from Start in steps of Richtung (+1 down, -1 up) to the first line of type Typ with
     ''' the same Level as Start, or returns -1. A matching If and Endif share a Level because Endif
     ''' lowers the indent before it is recorded, so nested blocks at other levels are passed over.
+    ''' LevelVersatz shifts the level searched for: a Case sits one level deeper than its Select.
     ''' </summary>
-    Public Function SucheTyp(ByVal Typ As cIndentpunkte.eTyp, ByVal Start As Integer, ByVal Richtung As Integer) As Integer
+    Public Function SucheTyp(ByVal Typ As cIndentpunkte.eTyp, ByVal Start As Integer, ByVal Richtung As Integer, Optional ByVal LevelVersatz As Integer = 0) As Integer
         Dim ActLevel As Integer
         Dim Zeile As Integer
-        ActLevel = Indents(Start).Level
+        ActLevel = Indents(Start).Level + LevelVersatz
         Zeile = Start + Richtung
         Do While Zeile >= 0 And Zeile < Indents.Length
             If Not Indents(Zeile) Is Nothing Then
@@ -906,9 +907,9 @@ Public Class SoldeVia
                     letzteZeile = SucheTyp(cIndentpunkte.eTyp.endselect, Zeile, 1)
                     If letzteZeile > -1 Then Return True
                 Case cIndentpunkte.eTyp.case
-                    ersteZeile = SucheTyp(cIndentpunkte.eTyp.selectcase, Zeile, -1)
+                    ersteZeile = SucheTyp(cIndentpunkte.eTyp.selectcase, Zeile, -1, -1)
                     If ersteZeile < 0 Then Return False
-                    letzteZeile = SucheTyp(cIndentpunkte.eTyp.endselect, Zeile, 1)
+                    letzteZeile = SucheTyp(cIndentpunkte.eTyp.endselect, Zeile, 1, -1)
                     If letzteZeile > -1 Then Return True
                 Case cIndentpunkte.eTyp.endselect
                     ersteZeile = SucheTyp(cIndentpunkte.eTyp.selectcase, Zeile, -1)
@@ -958,7 +959,7 @@ Public Class SoldeVia
             Dim ndx As Integer = Indents.GetLength(0)
 
             If index >= ndx OrElse Indents(index) Is Nothing Then
-                For ndx = index - 1 To 0 Step -1
+                For ndx = Math.Min(index, Indents.GetLength(0)) - 1 To 0 Step -1
                     If Not Indents(ndx) Is Nothing Then
                         Return Indents(ndx).NextLevel
                     End If
