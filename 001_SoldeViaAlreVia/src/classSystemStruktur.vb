@@ -58,24 +58,24 @@ Public Class classSystemStruktur
         ' TiCo gets its own short list, and none of the generation ranges below apply to it. Dec
         ' and Inc here name their argument var instead of value.
         If System = eSystem.TiCo Then
-            Struktur.SubFunktion_eintragen("Dec", New String() {"var"}, "", 0)
-            Struktur.SubFunktion_eintragen("Inc", New String() {"var"}, "", 0)
-            Struktur.SubFunktion_eintragen("Shift_Left", New String() {"value", "no"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Shift_Right", New String() {"value", "no"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("AbsI", New String() {"value"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Not", New String() {"value"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Read_Timer", New String() {""}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Sleep", New String() {"value"}, "", 0)
-            Struktur.SubFunktion_eintragen("NOPs", New String() {"value"}, "", 0)
-            Struktur.SubFunktion_eintragen("RingBuffer_Empty", New String() {"array_no", "par_no"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("RingBuffer_Full", New String() {"array_no", "par_no"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Refresh_RingBuffer", New String() {"array_no"}, "", 0)
-            Struktur.SubFunktion_eintragen("In", New String() {"addr"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Out", New String() {"addr", "value"}, "", 0)
+            _Struktur.SubFunktion_eintragen("Dec", New String() {"var"}, "", 0)
+            _Struktur.SubFunktion_eintragen("Inc", New String() {"var"}, "", 0)
+            _Struktur.SubFunktion_eintragen("Shift_Left", New String() {"value", "no"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Shift_Right", New String() {"value", "no"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("AbsI", New String() {"value"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Not", New String() {"value"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Read_Timer", New String() {""}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Sleep", New String() {"value"}, "", 0)
+            _Struktur.SubFunktion_eintragen("NOPs", New String() {"value"}, "", 0)
+            _Struktur.SubFunktion_eintragen("RingBuffer_Empty", New String() {"array_no", "par_no"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("RingBuffer_Full", New String() {"array_no", "par_no"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Refresh_RingBuffer", New String() {"array_no"}, "", 0)
+            _Struktur.SubFunktion_eintragen("In", New String() {"addr"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Out", New String() {"addr", "value"}, "", 0)
             ' Processdelay is a system variable and is registered in both branches.
-            Struktur.Dim_eintragen("Processdelay", "Long")
-            Struktur.SubFunktion_eintragen("Max_Long", New String() {"value1", "value2"}, "Long", 0)
-            Struktur.SubFunktion_eintragen("Min_Long", New String() {"value1", "value2"}, "Long", 0)
+            _Struktur.Dim_eintragen("Processdelay", "Long")
+            _Struktur.SubFunktion_eintragen("Max_Long", New String() {"value1", "value2"}, "Long", 0)
+            _Struktur.SubFunktion_eintragen("Min_Long", New String() {"value1", "value2"}, "Long", 0)
         Else
             _Struktur.SubFunktion_eintragen("Dec", New String() {"value"}, "", 0)
             _Struktur.SubFunktion_eintragen("Inc", New String() {"value"}, "", 0)
@@ -113,10 +113,10 @@ Public Class classSystemStruktur
                     _Struktur.SubFunktion_eintragen("Sleep", New String() {"value"}, "", 0)
                 End If
                 _Struktur.SubFunktion_eintragen("Reset_Event", New String() {""}, "", 0)
-                Struktur.SubFunktion_eintragen("Max_Long", New String() {"value1", "value2"}, "Long", 0)
-                Struktur.SubFunktion_eintragen("Min_Long", New String() {"value1", "value2"}, "Long", 0)
-                Struktur.SubFunktion_eintragen("Max_Float", New String() {"value1", "value2"}, "Float", 0)
-                Struktur.SubFunktion_eintragen("Min_Float", New String() {"value1", "value2"}, "Float", 0)
+                _Struktur.SubFunktion_eintragen("Max_Long", New String() {"value1", "value2"}, "Long", 0)
+                _Struktur.SubFunktion_eintragen("Min_Long", New String() {"value1", "value2"}, "Long", 0)
+                _Struktur.SubFunktion_eintragen("Max_Float", New String() {"value1", "value2"}, "Float", 0)
+                _Struktur.SubFunktion_eintragen("Min_Float", New String() {"value1", "value2"}, "Float", 0)
             End If
             ' T5 upward. T2 and T4 get no trigonometric or exponential functions.
             If System >= eSystem.T5 Then
