@@ -43,10 +43,10 @@ Public Class RichTextBoxAscii
         Try
             Dim Value As Integer
             Value = Asc(e.KeyChar)
-            ' Only typed characters 32 to 127 are let through. Characters that Asc cannot convert
-            ' are suppressed too. Pasted text does not pass this filter, so ParseText still checks
-            ' codes.
-            If Value < 32 OrElse Value > 127 Then
+            ' Only typed characters 32 to 127 and Backspace are let through. Characters that Asc
+            ' cannot convert are suppressed too. Pasted text does not pass this filter, so ParseText
+            ' still checks codes.
+            If (Value < 32 AndAlso Value <> 8) OrElse Value > 127 Then
                 e.Handled = True
             End If
         Catch ex As Exception
@@ -202,13 +202,13 @@ Public Class RichTextBoxAscii
                             Special &= GetColor(Color.Black)
                             Special &= GetBold(False)
                             Dim tmp As String = Text.Substring(CharIndex, 1)
-                            Special &= tmp
+                            Special &= EscapeRtf(tmp)
                             myData.Add(CByte(Asc(tmp)))
                             hx_pos += 1
                         Case 1
                             Special &= GetColor(Color.Red)
                             Special &= GetBold(True)
-                            Special &= Text.Substring(CharIndex, 1)
+                            Special &= EscapeRtf(Text.Substring(CharIndex, 1))
                             SetTextValid(False)
                         Case 2
                             Special &= GetColor(Color.Green)
@@ -221,7 +221,7 @@ Public Class RichTextBoxAscii
                             Special &= GetColor(Color.Red)
                             Special &= GetBold(True)
                             ' The red span runs from the opening slash to the current character.
-                            Special &= Text.Substring(hx_start_pos, CharIndex - hx_start_pos + 1)
+                            Special &= EscapeRtf(Text.Substring(hx_start_pos, CharIndex - hx_start_pos + 1))
                             SetTextValid(False)
                         Case 4
                             Special &= GetColor(Color.Green)
@@ -304,6 +304,10 @@ Public Class RichTextBoxAscii
         Return ret
     End Function
 
+    Private Function EscapeRtf(ByVal Value As String) As String
+        Return Value.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
+
     Private Sub ValdavioRichTextBoxAscii_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.TextChanged
         ParseText()
     End Sub
@@ -351,7 +355,9 @@ Public Class RichTextBoxAscii
             Return myData
         End Get
         Set(ByVal value As DataCollection)
+            If myData IsNot Nothing Then RemoveHandler myData.NewDataAdded, AddressOf DataToText
             myData = value
+            If myData IsNot Nothing Then AddHandler myData.NewDataAdded, AddressOf DataToText
         End Set
     End Property
 
