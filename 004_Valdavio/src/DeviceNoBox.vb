@@ -428,6 +428,8 @@ Partial Public Class DeviceNoBox
     'Die Deviced Nummern einzeichnen.
     If (e.Index >= 0) Then
 
+      e.DrawBackground()
+
       'Standartwerte
       Dim itemDeviceNumber As DeviceNumber
       Dim deviceNoFont As New Font(Me.Font, FontStyle.Regular)
@@ -491,6 +493,10 @@ Partial Public Class DeviceNoBox
         End If
 
       End If
+
+      deviceNoFont.Dispose()
+      deviceNoBrush.Dispose()
+      drawingAlignment.Dispose()
 
     End If
 
