@@ -91,9 +91,9 @@ Public Class ClassADTools
       Key = Registry.LocalMachine.OpenSubKey("SOFTWARE\Pelrolin Meßtechnik GmbH\ADwin\TiCo\ADtools")
       If Key IsNot Nothing Then
          Try
-            ' If InstallDir is missing, the default "" replaces the built-in path.
+            ' If InstallDir is missing or empty, the built-in path is kept.
             Dim TemporaryString As String = CStr(Key.GetValue("InstallDir", ""))
-            If Not TemporaryString Is Nothing Then Pfad = TemporaryString
+            If Not String.IsNullOrEmpty(TemporaryString) Then Pfad = TemporaryString
          Catch exc As Exception
          End Try
          Key.Close()
