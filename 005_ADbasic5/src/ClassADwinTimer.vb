@@ -102,6 +102,7 @@ Public Class ClassADwinTimer
         Set(ByVal value As Boolean)
             Dim timer_war_vorher_an As Boolean = Timer.Enabled
             Durchgangszaehler = 10
+            If value Then TiCoFehlerzaehler = 0
             Timer.Enabled = value
             ' Raised only on an on-to-off change; switching off a stopped timer stays silent.
             If timer_war_vorher_an <> value And value = False Then
@@ -147,6 +148,7 @@ Public Class ClassADwinTimer
     ''' </summary>
     Private Sub AdwinDaten_gelesen_Callback(ByVal ar As System.IAsyncResult)
         Try
+            CType(ar.AsyncState, ADwinDaten_lesen_Task).EndInvoke(ar)
             BesitzerForm.Invoke(New MethodInvoker(AddressOf ADwinDatenLesen_istBeendet))
         Catch ex As Exception
         End Try
@@ -178,8 +180,9 @@ Public Class ClassADwinTimer
                 Case Else
                     TiCoFehlerzaehler += 1
                     ErgebnisADwinDaten_lesen = eDatenErgebnis.DatenNichtGelesen
-                    ' Only OK resets the counter, so this takes three failing reads in a row;
-                    ' ADwinError and FalscherTreiber stop the timer at once without touching it.
+                    ' Only OK and switching the timer on reset the counter, so this takes three failing
+                    ' reads in a row; ADwinError and FalscherTreiber stop the timer at once without
+                    ' touching it.
                     If TiCoFehlerzaehler >= 3 Then ErgebnisADwinDaten_lesen = eDatenErgebnis.Fehler
                     Return
             End Select
@@ -192,7 +195,7 @@ Public Class ClassADwinTimer
         ' the next one.
         If ADwin_DatenLesenTaskAktiv Then Return 'wenn noch Asynchron gelesen wird, dann nicht nochmal
         Dim mt As New ADwinDaten_lesen_Task(AddressOf ADwinDaten_lesen)
-        mt.BeginInvoke(ADwin.DeviceNo, FCompilerOptions.intModulAddress, AddressOf AdwinDaten_gelesen_Callback, Nothing)
+        mt.BeginInvoke(ADwin.DeviceNo, FCompilerOptions.intModulAddress, AddressOf AdwinDaten_gelesen_Callback, mt)
         ' Setting the flag after BeginInvoke is fine: the completion clears it through Invoke on
         ' this UI thread, which cannot happen before this handler returns.
         ADwin_DatenLesenTaskAktiv = True
