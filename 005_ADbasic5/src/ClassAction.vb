@@ -142,6 +142,7 @@ Public Class ClassAction
       MenuItem.Text = _Text
       MenuItem.ShortcutKeyDisplayString = _ShortCutText
       MenuItem.Enabled = _Enabled
+      MenuItem.Checked = _Checked
       If _imageNr >= 0 Then
          MenuItem.Image = ImageList.Images.Item(_imageNr)
       End If
@@ -157,6 +158,7 @@ Public Class ClassAction
          Button.ToolTipText = _TooltipText
       End If
       Button.Enabled = _Enabled
+      Button.Checked = _Checked
       If _imageNr >= 0 Then
          Button.Image = ImageList.Images.Item(_imageNr)
       End If
