@@ -58,8 +58,8 @@ End Class
 #Region "ClassFeedbackAgent"
 ''' <summary>
 ''' Builds a report with application version, user, machine and domain name, current directory and
-''' drives, and mails it on a background thread. Send failures are swallowed. One MailMessage is
-''' reused for all reports.
+''' drives, and mails it on a background thread. Send failures are swallowed. Each report gets
+''' its own MailMessage.
 ''' </summary>
 Public Class ClassFeedbackAgent
     Private _SendThread As Threading.Thread
@@ -98,12 +98,13 @@ Public Class ClassFeedbackAgent
         s &= "Environment.WorkingSet = " & Environment.WorkingSet.ToString & vbNewLine & vbNewLine
         Return s
     End Function
-    Private Sub SendEmailThread()
+    Private Sub SendEmailThread(ByVal Msg As Net.Mail.MailMessage)
         Try
-            With _MailMsg
-                Dim dummy As New Net.Mail.SmtpClient
-                dummy.Host = ("mail.feedback.example")
-                dummy.Send(_MailMsg)
+            With Msg
+                Using dummy As New Net.Mail.SmtpClient
+                    dummy.Host = ("mail.feedback.example")
+                    dummy.Send(Msg)
+                End Using
             End With
         Catch ex As Exception
         End Try
@@ -114,8 +115,10 @@ Public Class ClassFeedbackAgent
     ''' </summary>
     Private Sub SendEmail(ByVal Subject As String, ByVal Body As String)
         Try
-            _MailMsg.Subject = Subject
-            _MailMsg.Body = Body
+            Dim Msg As New Net.Mail.MailMessage(_MailMsg.From, _MailMsg.To(0))
+            Msg.BodyEncoding = _MailMsg.BodyEncoding
+            Msg.Subject = Subject.Replace(vbCr, " ").Replace(vbLf, " ")
+            Msg.Body = Body
             Try
                 If Not _SendThread Is Nothing Then Threading.Thread.Sleep(1000)
                 If Not _SendThread Is Nothing Then
@@ -123,7 +126,7 @@ Public Class ClassFeedbackAgent
                     _SendThread = Nothing
                 End If
                 If _SendThread Is Nothing Then
-                    _SendThread = New Threading.Thread(AddressOf SendEmailThread)
+                    _SendThread = New Threading.Thread(Sub() SendEmailThread(Msg))
                     _SendThread.Start()
                 End If
             Catch
@@ -264,8 +267,10 @@ Public Class ClassInfoZeilen
     ''' </summary>
     Public Function AsString() As String
         Dim s As String = ""
+        Dim Erste As Boolean = True
         For Each zeile As ClassInfoZeile In Zeilen
-            If s <> "" Then s &= vbNewLine
+            If Not Erste Then s &= vbNewLine
+            Erste = False
             s &= zeile.Originalzeile
         Next
         Return s
@@ -349,12 +354,14 @@ Public Class ClassRecentFiles
             Dim temp As String = Name
             ' Ampersands are doubled so they show literally instead of marking an access key, e.g.
             ' "A&B.bas" becomes "A&&B.bas"; Tag keeps the unescaped path.
-            For i As Integer = 0 To Name.Length - 1
+            Dim i As Integer = 0
+            Do While i < temp.Length
                 If CStr(temp(i)) = "&" Then
                     temp = temp.Insert(i, "&")
                     i += 1
                 End If
-            Next
+                i += 1
+            Loop
 
             ' The leading "&" with Z Mod 10 gives access keys 1 to 9, and 0 for the tenth entry.
             Dim Wert As New ToolStripMenuItem("&" & (Z Mod 10).ToString & " " & temp)
