@@ -400,9 +400,11 @@ Public Class ClassTiCo
 
                 ' DX is reported in MB, PM and DM in KB. 16 becomes 16777216. A DX of 2048 or more
                 ' overflows Integer and ends in the Catch.
-                AdwinDaten.Mem_DX = Ergebnis(4) * 1024 * 1024
-                AdwinDaten.Mem_PM = Ergebnis(5) * 1024
-                AdwinDaten.Mem_DM = Ergebnis(6) * 1024
+                If ret = retTyp.OK Then
+                    AdwinDaten.Mem_DX = Ergebnis(4) * 1024 * 1024
+                    AdwinDaten.Mem_PM = Ergebnis(5) * 1024
+                    AdwinDaten.Mem_DM = Ergebnis(6) * 1024
+                End If
 
             End If
             Return ret
@@ -559,16 +561,16 @@ Public Class ClassTiCo
         Dim laenge As Integer
         Try
             If Not FileExists(Dateiname) Then Return retTyp.Fehler
-            Dim Fs As New System.IO.FileStream(Dateiname, IO.FileMode.Open, IO.FileAccess.Read)
-            Dim Br As New IO.BinaryReader(Fs)
-            If Fs.Length / 4 > 32768 Then Return retTyp.Fehler
-            laenge = CInt(Fs.Length / 4)
-            Dim i As Integer
-            For i = 1 To laenge
-                puffer(i) = Br.ReadInt32
-            Next
-            Br.Close()
-            Fs.Close()
+            Using Fs As New System.IO.FileStream(Dateiname, IO.FileMode.Open, IO.FileAccess.Read), Br As New IO.BinaryReader(Fs)
+                If Fs.Length / 4 > 32768 Then Return retTyp.Fehler
+                laenge = CInt(Fs.Length \ 4)
+                Dim i As Integer
+                For i = 1 To laenge
+                    puffer(i) = Br.ReadInt32
+                Next
+                Br.Close()
+                Fs.Close()
+            End Using
         Catch ex As Exception
             Return retTyp.Fehler
         End Try
