@@ -8,9 +8,9 @@ Public Class ClassUcDockManager
         Inherits ToolStripRenderer
         Protected Overrides Sub OnRenderToolStripBackground(ByVal e As System.Windows.Forms.ToolStripRenderEventArgs)
             MyBase.OnRenderToolStripBackground(e)
-            e.Graphics.FillRectangle(New SolidBrush(SystemColors.ControlLight), e.AffectedBounds)
+            e.Graphics.FillRectangle(SystemBrushes.ControlLight, e.AffectedBounds)
             ' Separator line on the right edge of the strip, one pixel inside its width.
-            e.Graphics.DrawLine(New Pen(SystemColors.ControlDark), e.AffectedBounds.Width - 1, 0, e.AffectedBounds.Width - 1, e.AffectedBounds.Height - 1) ''明度線を描画
+            e.Graphics.DrawLine(SystemPens.ControlDark, e.AffectedBounds.Width - 1, 0, e.AffectedBounds.Width - 1, e.AffectedBounds.Height - 1) ''明度線を描画
         End Sub
         Protected Overrides Sub OnRenderButtonBackground(ByVal e As System.Windows.Forms.ToolStripItemRenderEventArgs)
             MyBase.OnRenderButtonBackground(e)
@@ -24,8 +24,8 @@ Public Class ClassUcDockManager
             New Point(CInt(r.Width) - 1, CInt(r.Height) - 3), _
             New Point(CInt(r.Width) - 3, CInt(r.Height) - 1), _
             New Point(0, CInt(r.Height) - 1)}
-            If CType(e.Item, ToolStripButton).Selected Then e.Item.BackColor = SystemColors.ControlLightLight : e.Graphics.FillRectangle(New SolidBrush(SystemColors.ControlLightLight), e.Item.Bounds) '' マウスオーバによって選択された場合は明度の高い色にする
-            e.Graphics.DrawLines(New Pen(SystemColors.ControlDark), p)
+            If CType(e.Item, ToolStripButton).Selected Then e.Item.BackColor = SystemColors.ControlLightLight : e.Graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(Point.Empty, e.Item.Size)) '' マウスオーバによって選択された場合は明度の高い色にする
+            e.Graphics.DrawLines(SystemPens.ControlDark, p)
         End Sub
     End Class
     Public Enum enuDockTyp
@@ -120,7 +120,7 @@ Public Class ClassUcDockManager
         Try
             Dim FrmOpen As FrmMuster = CType(CType(sender, System.Windows.Forms.ToolStripButton).Tag, FrmMuster)
             Dim pan As Panel = CType(FrmOpen.PanMain.Parent, Panel)
-            If Not FrmOpen Is pan.Controls(0) Then
+            If Not FrmOpen.PanMain Is pan.Controls(0) Then
                 Dim blnAbbrechen As Boolean = False
                 ' The front panel is asked through doEventInDenHintergrund whether it may go to
                 ' the background. If it sets blnAbbrechen, it stays in front.
@@ -395,9 +395,9 @@ Public Class ClassUcDockManager
         ' untouched.
         For idx As Integer = 0 To MaxLines
             Dim line As String = Reg.getValue("ToolboxWindow" & idx.ToString, "")
-            If line = "" Then Return False '' Für Update-Kompatibilität
+            If line = "" Then Reg.close() : Return False '' Für Update-Kompatibilität
             strLines(idx) = line.Split(" "c)
-            If strLines(idx).GetLength(0) <> 2 Then Return False
+            If strLines(idx).GetLength(0) <> 2 Then Reg.close() : Return False
         Next
         ' Both lists are emptied and the panel is reset to docked, visible mode before docking, so
         ' each entry adds its window once to an empty list.
@@ -490,7 +490,7 @@ Public Class ClassUcDockManager
             Dim rect As Rectangle = Reg.getValue("MainWindowRect", New Rectangle(-1, -1, -1, -1))
             If rect.Width > 0 Then
                 Dim wrkArea As Rectangle = Screen.FromControl(FHauptform).WorkingArea
-                If rect.X < wrkArea.Right Or rect.Y < wrkArea.Bottom Then '' Konnte es passieren, dass das Hauptfenster total "verschoben" ist?
+                If rect.X < wrkArea.Right And rect.Y < wrkArea.Bottom Then '' Konnte es passieren, dass das Hauptfenster total "verschoben" ist?
                     With FHauptform
                         .Location = New Point(rect.X, rect.Y)
                         .Size = New Size(rect.Width, rect.Height)
