@@ -130,8 +130,9 @@ Public Class DeviceBox
         If b_focus Then e.DrawFocusRectangle()
 
         Dim o As DeviceEintrag = CType(Items.Item(e.Index), DeviceEintrag)
+        Dim fb As New SolidBrush(ForeColor)
         Try
-            Dim b As Brush = New SolidBrush(ForeColor)
+            Dim b As Brush = fb
             If b_disabled Then
                 b = Brushes.Gray
             ElseIf b_selected Then
@@ -141,7 +142,7 @@ Public Class DeviceBox
             If Not b_disabled Then
                 ' IL treats white as transparent, so this box keeps the gaps in the icon white
                 ' instead of showing the highlight colour.
-                e.Graphics.FillRectangle(New SolidBrush(Color.White), New Rectangle(2, e.Bounds.Top + 1, 30, 16))
+                e.Graphics.FillRectangle(Brushes.White, New Rectangle(2, e.Bounds.Top + 1, 30, 16))
             End If
             ' Device Nummer im Hex Code zeichnen
             e.Graphics.DrawString(Hex(o.DeviceNo), Font, b, 40, e.Bounds.Top + 2)
@@ -158,7 +159,9 @@ Public Class DeviceBox
                     e.Graphics.DrawImage(IL.Images(3), New Point(2, e.Bounds.Top + 1))
                 Case Else
             End Select
-        Finally : End Try
+        Finally
+            fb.Dispose()
+        End Try
     End Sub
 #End Region
 
