@@ -60,8 +60,8 @@ Public Class DreiDLinie
         ' Vertical midpoint in client coordinates; CInt rounds half to even, so height 5 gives y 2
         ' and height 7 gives y 4.
         Dim y As Integer = CInt((Bottom - Top) / 2)
-        pe.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.SystemColors.ControlDark), 0, y, Width, y)
+        pe.Graphics.DrawLine(System.Drawing.SystemPens.ControlDark, 0, y, Width, y)
         ' The white line one pixel below the dark one gives the etched 3D look.
-        pe.Graphics.DrawLine(New System.Drawing.Pen(System.Drawing.Color.White), 0, y + 1, Width, y + 1)
+        pe.Graphics.DrawLine(System.Drawing.Pens.White, 0, y + 1, Width, y + 1)
     End Sub
 End Class
