@@ -187,7 +187,7 @@ Public Class FCompiler
     ''' <param name="Datei"></param>
     ''' <param name="Text"></param>
     Private Function Makedatei_anlegen(ByVal Datei As String, ByVal Text As String) As Boolean
-        ' Returns False on any write error; the exception is swallowed.
+        ' Returns False on any write error after reporting it.
         Dim ret As Boolean = False
 
         Try
@@ -198,7 +198,7 @@ Public Class FCompiler
             End Using
 
         Catch ex As Exception
-
+            Fehlermeldung(ex)
         End Try
         Return ret
     End Function
@@ -331,6 +331,7 @@ Public Class FCompiler
                 Process.Start()
             Catch e As Exception
                 Fehlermeldung(e)
+                Return False
             End Try
 
             Dim RP As DelReadProzessout
@@ -362,6 +363,7 @@ Public Class FCompiler
                         Return False
                     End If
                 End While
+                RP.EndInvoke(AR)
 
                 temp = Me.globalout
                 ' In VB an empty string compares equal to Nothing, so empty lines are skipped here
@@ -393,11 +395,10 @@ Public Class FCompiler
             End While
 
             ' Reads lines still buffered after the exit. Here every line containing a percent sign
-            ' is dropped, and the first empty line stops reading, because it also compares equal
-            ' to Nothing.
+            ' is dropped; reading stops only at the end of the stream.
             out = Process.StandardOutput.ReadLine()
 
-            While out <> Nothing
+            While out IsNot Nothing
                 If out.IndexOf("%") < 0 Then
                     CompilerText.Add(out)
                 End If
@@ -408,6 +409,7 @@ Public Class FCompiler
         Finally
             ' Runs on every path, including the early returns and the return after a kill.
             Me.Hide()
+            If Process IsNot Nothing Then Process.Dispose()
         End Try
     End Function
 
@@ -523,6 +525,7 @@ Public Class FCompiler
                 Process.Start()
             Catch e As Exception
                 Fehlermeldung(e)
+                Return False
             End Try
 
             Dim RP As FCompiler.DelReadProzessout
@@ -549,6 +552,7 @@ Public Class FCompiler
                         Return False
                     End If
                 End While
+                RP.EndInvoke(AR)
 
                 Temp = Me.globalout
 
@@ -574,7 +578,7 @@ Public Class FCompiler
 
             Out = Process.StandardOutput.ReadLine()
 
-            While Out <> Nothing
+            While Out IsNot Nothing
                 If Out.IndexOf("%") < 0 Then
                     CompilerText.Add(Out)
                 End If
@@ -584,6 +588,7 @@ Public Class FCompiler
 
         Finally
             Me.Hide()
+            If Process IsNot Nothing Then Process.Dispose()
 
         End Try
 
@@ -672,6 +677,7 @@ Public Class FCompiler
                 Process.Start()
             Catch e As Exception
                 Fehlermeldung(e)
+                Return False
             End Try
 
             Dim RP As FCompiler.DelReadProzessout
@@ -698,6 +704,7 @@ Public Class FCompiler
                         Return False
                     End If
                 End While
+                RP.EndInvoke(AR)
 
                 Temp = Me.globalout
 
@@ -723,7 +730,7 @@ Public Class FCompiler
 
             Out = Process.StandardOutput.ReadLine()
 
-            While Out <> Nothing
+            While Out IsNot Nothing
                 If Out.IndexOf("%") < 0 Then
                     CompilerText.Add(Out)
                 End If
@@ -734,6 +741,7 @@ Public Class FCompiler
 
         Finally
             Me.Hide()
+            If Process IsNot Nothing Then Process.Dispose()
 
         End Try
 
@@ -777,6 +785,7 @@ Public Class FCompiler
                 Process.Start()
             Catch e As Exception
                 Fehlermeldung(e)
+                Return False
             End Try
 
 
@@ -807,7 +816,7 @@ Public Class FCompiler
             ' True only if a non-empty line was read.
             Return Version <> ""
         Finally
-
+            If Process IsNot Nothing Then Process.Dispose()
         End Try
 
 
