@@ -173,6 +173,7 @@ Public Class FCompilerOptions
             key.SetValue("ADwinProzessor", GetProcessorIndex(intProcessor))
             ' Prozessor is always written as 8, whatever CPU is selected.
             key.SetValue("Prozessor", 8)
+            key.Close()
         End If
 
         key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Pelrolin Meßtechnik GmbH\ADwin\TiCo\Addressen")
@@ -187,6 +188,7 @@ Public Class FCompilerOptions
             Catch ex As Exception
             End Try
             key.SetValue("CardId", intModulAdresse)
+            key.Close()
         End If
 
         key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey("Software\Pelrolin Meßtechnik GmbH\ADwin\TiCo\Option")
@@ -195,6 +197,7 @@ Public Class FCompilerOptions
             ' applies Not.
             key.SetValue("Bootmode", IIf(blnLoadStandard = True, 0, 1))
             key.SetValue("Remember_devicno", IIf(blnRemember = True, 1, 0))
+            key.Close()
         End If
     End Sub
 
