@@ -289,12 +289,13 @@ Partial Public Class FHauptform
         ' Status 1 of process 14 is read as "TiCo driver already running". Otherwise the driver
         ' file is loaded from the startup folder and started with Start_Process(13).
         If clADwinTimer.ADwin.Process_Status(14) <> 1 Then
-            If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) Then
-                ' Start_Process runs only when Load_Process returns 1. A missing file or a failed
-                ' load starts nothing, yet the function still reads the info and returns True.
-                If clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
-                    clADwinTimer.ADwin.Start_Process(13)
-                End If
+            ' Start_Process runs only when Load_Process returns 1. A missing file or a failed
+            ' load shows a message and returns False.
+            If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) AndAlso clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
+                clADwinTimer.ADwin.Start_Process(13)
+            Else
+                Fehlermeldung(eFehlermelung.Nicht_Initialisert_fuer_TiCo, "")
+                Return False
             End If
         Else
             Dim aaa As New ClassTiCo(clADwinTimer.ADwin)
@@ -316,10 +317,11 @@ Partial Public Class FHauptform
                 ' is reloaded only if the status is no longer 1.
                 System.Threading.Thread.Sleep(100)
                 If clADwinTimer.ADwin.Process_Status(14) <> 1 Then
-                    If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) Then
-                        If clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
-                            clADwinTimer.ADwin.Start_Process(13)
-                        End If
+                    If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) AndAlso clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
+                        clADwinTimer.ADwin.Start_Process(13)
+                    Else
+                        Fehlermeldung(eFehlermelung.Nicht_Initialisert_fuer_TiCo, "")
+                        Return False
                     End If
                 End If
             End If
