@@ -111,6 +111,11 @@ Partial Public Class FHauptform
         Me.ActionCut.Enabled = True
         Me.ActionCopy.Enabled = True
         Me.ActionPaste.Enabled = True
+        Me.ActionSelectAll.Enabled = True
+        Me.ActionFind.Enabled = True
+        Me.ActionFindNext.Enabled = True
+        Me.ActionReplace.Enabled = True
+        Me.ActionGotoLine.Enabled = True
     End Sub
 
     Private Sub doActionCutCopyPaste(ByVal sender As ClassAction, ByVal e As System.EventArgs)
