@@ -667,32 +667,35 @@ Partial Public Class FHauptform
                 Reader = New StreamReader(Path.ChangeExtension(ADBasicBinDatei, ".WRN"), System.Text.Encoding.GetEncoding("ISO-8859-1"))
                 Errors = False
             End Try
-            Zeile = Reader.ReadLine
-            Do Until Zeile Is Nothing
-                ' Replaces the name of the compiled copy with Originaldateiname, so the output
-                ' lines and error jumps point at the user's file. The match ignores case.
-                If Originaldateiname <> "" Then
-                    Dim Index As Integer = Zeile.ToUpper.IndexOf(ADBasicBasDatei.ToUpper)
-                    If Index > 0 Then
-                        Zeile = Zeile.Remove(Index, ADBasicBasDatei.Length)
-                        Zeile = Zeile.Insert(Index, Originaldateiname)
-                    End If
-                End If
-                'Prüfen ob die Includedatei direkt mit Punkt anfängt. z.B.: ADCMD.INC und ohne Pfad wird der relative Pfad hinzugefügt
-                Dim IncFile As String = OutputFenster.FehlerzeilenDatei(Zeile)
-                ' The extension test comes first, so Chars(0) is never evaluated on an empty name.
-                ' Only lines with a nonzero line number are rewritten.
-                If Path.GetExtension(IncFile).ToUpper = ".INC" AndAlso IncFile.Chars(0) = "." AndAlso OutputFenster.FehlerzeilenNummer(Zeile) <> 0 Then
-                    ' Relative include paths are resolved against the folder of the compiled .bas
-                    ' file. For example, Pfad C:\Work with ..\Inc\ADCMD.INC becomes
-                    ' C:\Inc\ADCMD.INC.
-                    Dim AbsoluteDatei As String = IO.Path.GetFullPath(IO.Path.Combine(Pfad, IncFile))
-                    Zeile = Zeile.Replace(IncFile, AbsoluteDatei)
-                End If
-                Me.OutputFenster.NeueZeile(Zeile, False)
+            Try
                 Zeile = Reader.ReadLine
-            Loop
-            Reader.Close()
+                Do Until Zeile Is Nothing
+                    ' Replaces the name of the compiled copy with Originaldateiname, so the output
+                    ' lines and error jumps point at the user's file. The match ignores case.
+                    If Originaldateiname <> "" Then
+                        Dim Index As Integer = Zeile.ToUpper.IndexOf(ADBasicBasDatei.ToUpper)
+                        If Index >= 0 Then
+                            Zeile = Zeile.Remove(Index, ADBasicBasDatei.Length)
+                            Zeile = Zeile.Insert(Index, Originaldateiname)
+                        End If
+                    End If
+                    'Prüfen ob die Includedatei direkt mit Punkt anfängt. z.B.: ADCMD.INC und ohne Pfad wird der relative Pfad hinzugefügt
+                    Dim IncFile As String = OutputFenster.FehlerzeilenDatei(Zeile)
+                    ' The extension test comes first, so Chars(0) is never evaluated on an empty name.
+                    ' Only lines with a nonzero line number are rewritten.
+                    If Path.GetExtension(IncFile).ToUpper = ".INC" AndAlso IncFile.Chars(0) = "." AndAlso OutputFenster.FehlerzeilenNummer(Zeile) <> 0 Then
+                        ' Relative include paths are resolved against the folder of the compiled .bas
+                        ' file. For example, Pfad C:\Work with ..\Inc\ADCMD.INC becomes
+                        ' C:\Inc\ADCMD.INC.
+                        Dim AbsoluteDatei As String = IO.Path.GetFullPath(IO.Path.Combine(Pfad, IncFile))
+                        Zeile = Zeile.Replace(IncFile, AbsoluteDatei)
+                    End If
+                    Me.OutputFenster.NeueZeile(Zeile, False)
+                    Zeile = Reader.ReadLine
+                Loop
+            Finally
+                Reader.Close()
+            End Try
             Compilertext_ausgeben(Compilertext)
             Return Errors
         Catch ex As Exception
