@@ -286,6 +286,7 @@ Partial Public Class FHauptform
             ' Changed includes must be on disk before any compile; if this returns False the scan
             ' stops here.
             If Not Geaenderte_Inc_Dateien_Fuers_Scannen_zwischenSpeichern(Operationen) Then
+                Operationen.Ausfuehren()
                 Exit Sub
             End If
             Try
@@ -374,7 +375,7 @@ Partial Public Class FHauptform
                                                     Case ClassDateiInfo.eDateityp.LIB
                                                         'Eine *.lib Datei kann man nicht scannen, bzw. es kommt nichts raus
                                                     Case ClassDateiInfo.eDateityp.BAS
-                                                        If TempFE.DateiInfo.Geaendert Or FE.DateiInfo.Hat_sich_die_Quelldatei_geaendert Then
+                                                        If TempFE.DateiInfo.Geaendert Or TempFE.DateiInfo.Hat_sich_die_Quelldatei_geaendert Then
                                                             'geänderte und offene Datei zwischenspeichern
                                                             Dim DateinameSav = Path.ChangeExtension(TempFE.DateiInfo.DateiNameMitPfad, ".sav.bas")
                                                             Operationen.Neue_Operation(ClassDateiOperationen.eOperation.Loeschen, DateinameSav, "")
