@@ -45,9 +45,9 @@ Public Class FLibOptions
 
         DateiInfo_Nach_Form()
 
-        If MyBase.ShowDialog(FHauptform.oberstes_Fenster) = Windows.Forms.DialogResult.OK Then
-            Form_Nach_DateiInfo()
-        End If
+        Do While MyBase.ShowDialog(FHauptform.oberstes_Fenster) = Windows.Forms.DialogResult.OK
+            If Form_Nach_DateiInfo() Then Exit Do
+        Loop
 
         ' Runs after both OK and Cancel.
         DateiInfo.StatusBar_Aktualisieren()
