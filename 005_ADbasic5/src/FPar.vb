@@ -289,7 +289,7 @@ Public Class FPar
         If (e.State And DataGridViewElementStates.Selected) > 0 Then Exit Sub
 
         ' Column 1 and a disabled grid always use the disabled colour and ignore usage.
-        If (Not DgvParameter.Enabled) Or (e.ColumnIndex = 1) Then
+        If (Not Datagrid_enabled) Or (e.ColumnIndex = 1) Then
             farbe = FarbeDisabled
         Else
             If e.ColumnIndex = 0 Then
@@ -310,7 +310,9 @@ Public Class FPar
 
         With e.CellBounds
             ' The fill starts 1 pixel right, so the left grid line is not painted over.
-            e.Graphics.FillRectangle(New SolidBrush(farbe), New Rectangle(.X + 1, .Y, .Width - 1, .Height))
+            Using pinsel As New SolidBrush(farbe)
+                e.Graphics.FillRectangle(pinsel, New Rectangle(.X + 1, .Y, .Width - 1, .Height))
+            End Using
         End With
 
         e.PaintContent(e.CellBounds)
@@ -319,7 +321,9 @@ Public Class FPar
             .Offset(5, 0)
         End With
 
-        e.Graphics.DrawRectangle(New Pen(DgvParameter.GridColor), e.CellBounds)
+        Using stift As New Pen(DgvParameter.GridColor)
+            e.Graphics.DrawRectangle(stift, e.CellBounds)
+        End Using
 
         ' Stops the default painting from drawing over the custom background.
         e.Handled = True
@@ -327,9 +331,11 @@ Public Class FPar
 
     Private Sub DataGridView1_RowPostPaint(ByVal sender As Object, ByVal e As DataGridViewRowPostPaintEventArgs) Handles DgvParameter.RowPostPaint
         ' Covers the header and writes a 1-based number, so row index 0 shows "1".
-        e.Graphics.FillRectangle( _
-            New SolidBrush(SystemColors.Control), _
-            New RectangleF(e.RowBounds.X + 2, e.RowBounds.Y + 2, 20, e.RowBounds.Height - 4))
+        Using pinsel As New SolidBrush(SystemColors.Control)
+            e.Graphics.FillRectangle( _
+                pinsel, _
+                New RectangleF(e.RowBounds.X + 2, e.RowBounds.Y + 2, 20, e.RowBounds.Height - 4))
+        End Using
 
         e.Graphics.DrawString( _
             (e.RowIndex + 1).ToString, _
