@@ -327,8 +327,8 @@ Public Class FProject
 
         ''Rectangle auf dem Scherm? Links?
         If intLeft > oRectangle.X + oRectangle.Width Then
+            intRight = oRectangle.X + intRight - intLeft
             intLeft = oRectangle.X
-            intRight = oRectangle.Y
         End If
 
         Dim fensterStatus As FormWindowState = CType(fenWinState, System.Windows.Forms.FormWindowState)
@@ -413,6 +413,9 @@ Public Class FProject
             Dim SuchDatei As String = System.IO.Path.Combine( _
             myEngtry.SubItems(1).Text, myEngtry.Text)
             Try
+                If myEngtry.SubItems(1).Text.StartsWith(".") Then
+                    SuchDatei = System.IO.Path.Combine(IO.Path.GetDirectoryName(AktuellesProjekt), SuchDatei)
+                End If
                 SuchDatei = IO.Path.GetFullPath(SuchDatei).ToUpper
             Catch ex As Exception
 
@@ -563,11 +566,12 @@ Public Class FProject
             Dim strNeuerPfad As String = Pfad
             ' For the untitled project " " the absolute Pfad is returned unchanged.
             If Projekt <> " " Then
-                Dim strProjektPfad As String = IO.Path.GetDirectoryName(Projekt)
+                Dim strProjektPfad As String = IO.Path.GetDirectoryName(Projekt).TrimEnd(IO.Path.DirectorySeparatorChar)
                 ' Case-insensitive prefix test. With project folder C:\P and Pfad C:\P\src the
                 ' result is ".\src", and Pfad C:\P gives ".".
                 If strProjektPfad.Length <= Pfad.Length Then
-                    If Pfad.Substring(0, strProjektPfad.Length).ToUpper = strProjektPfad.ToUpper Then
+                    If Pfad.Substring(0, strProjektPfad.Length).ToUpper = strProjektPfad.ToUpper AndAlso _
+                       (Pfad.Length = strProjektPfad.Length OrElse Pfad(strProjektPfad.Length) = IO.Path.DirectorySeparatorChar) Then
                         Dim strUnterPfad As String = "." & Pfad.Substring(strProjektPfad.Length)
                         strNeuerPfad = strUnterPfad
                     End If
