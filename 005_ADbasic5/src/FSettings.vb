@@ -63,8 +63,7 @@ Public Class FSettings
                 PT = CType(TN.Tag, Panel)
                 ' "KEditor" and "KEditorAllgemein" share one panel. Comparing by identity keeps it
                 ' visible even when the walk meets the other node that points to it.
-                If P IsNot Nothing AndAlso P Is PT Then Continue For
-                PT.Visible = False
+                If P Is Nothing OrElse P IsNot PT Then PT.Visible = False
             End If
 
             If TN.Nodes.Count > 0 Then Panels_Abschalten(TN.Nodes, P)
@@ -153,8 +152,10 @@ Public Class FSettings
             Else : .SetValue("Indent", "no")
             End If
 
-            ' The tab size combo box is editable, so its text must parse as an integer here.
-            .SetValue("Tabsize", Integer.Parse(Me.cobTabSize.Text))
+            ' The tab size combo box is editable, so its text is stored only if it parses as an
+            ' integer.
+            Dim TabSize As Integer
+            If Integer.TryParse(Me.cobTabSize.Text, TabSize) Then .SetValue("Tabsize", TabSize)
             .SetValue("ShowLineNumbers", cbShowLineNo.Checked)
             .SetValue("IndentEvent", CBIndentSections.Checked)
             .SetValue("ColumnmarkVisible", cbColumnMarkVisible.Checked)
