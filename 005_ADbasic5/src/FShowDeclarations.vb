@@ -166,6 +166,11 @@ Public Class FShowDeclarations
         Next
         ListViews.Clear()
 
+        Do While Me.TC.TabPages.Count > 0
+            Dim Seite As TabPage = Me.TC.TabPages(0)
+            Me.TC.TabPages.Remove(Seite)
+            Seite.Dispose()
+        Loop
         Me.TC.TabPages.Clear()
     End Sub
 
