@@ -21,6 +21,7 @@ Public Class FStopAndWaitForStop
         Catch ex As Exception
             Me.Timer.Enabled = False
             Fehlermeldung(ex)
+            Return Windows.Forms.DialogResult.Cancel
         End Try
     End Function
 
@@ -41,7 +42,7 @@ Public Class FStopAndWaitForStop
             ' A failed status read closes the dialog as Cancel.
             Me.Timer.Enabled = False
             Me.DialogResult = Windows.Forms.DialogResult.Cancel
-            Throw New Exception(ex.Message)
+            Fehlermeldung(ex)
         End Try
     End Sub
 
