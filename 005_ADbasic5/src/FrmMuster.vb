@@ -40,9 +40,11 @@ Public Class FrmMuster
             e.Graphics.DrawIcon(Icon, New Rectangle(4, 4, 16, 16))
             xVersch = 16
         End If
-        e.Graphics.DrawString(Text, New Font(Font, FontStyle.Bold), Brushes.Black, 6 + xVersch, 6)
-        xVersch += CInt(e.Graphics.MeasureString(Text, New Font(Font, FontStyle.Bold)).Width)
-        e.Graphics.DrawString(Beschreibung, New Font(Font, FontStyle.Regular), Brushes.Black, 10 + xVersch, 6)
+        Using fntFett As New Font(Font, FontStyle.Bold), fntNormal As New Font(Font, FontStyle.Regular)
+            e.Graphics.DrawString(Text, fntFett, Brushes.Black, 6 + xVersch, 6)
+            xVersch += CInt(e.Graphics.MeasureString(Text, fntFett).Width)
+            e.Graphics.DrawString(Beschreibung, fntNormal, Brushes.Black, 10 + xVersch, 6)
+        End Using
     End Sub
     <DefaultValue(True)> _
     Property IconAnzeigen() As Boolean
