@@ -51,7 +51,7 @@ Module ModulGlobal
             TiCoBasicCompilerExe = CStr(ADwin.GetValue("TiCoBasic", "")).ToUpper()
             ' If the entry is empty, GetDirectoryName throws, and the Catch falls back to the
             ' default path.
-            TiCoBasicCompilerExe = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(TiCoBasicCompilerExe), "TiCoCompiler.exe")
+            TiCoBasicCompilerExe = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(TiCoBasicCompilerExe), "TiCoBasicCompiler.exe")
          End If
          If Not FileExists(TiCoBasicCompilerExe) Then
             TiCoBasicCompilerExe = "c:\ADwin\TiCoBasic\TiCoBasicCompiler.exe"
