@@ -4,8 +4,9 @@ Public Class UCDebugFenster
     Private anzFehler As Integer = 0
 
     Private Sub lblHeader_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lblHeader.Paint
-        Dim brush As New System.Drawing.Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, lblHeader.Height), Color.White, SystemColors.Control)
-        e.Graphics.FillRectangle(brush, lblHeader.Bounds)
+        Using brush As New System.Drawing.Drawing2D.LinearGradientBrush(New PointF(0, 0), New PointF(0, lblHeader.Height), Color.White, SystemColors.Control)
+            e.Graphics.FillRectangle(brush, lblHeader.Bounds)
+        End Using
         ' This handler runs after the label has drawn itself, so the fill covers the default text,
         ' which is then redrawn in red at (2, 0).
         e.Graphics.DrawString(lblHeader.Text, lblHeader.Font, Brushes.Red, 2, 0)
