@@ -58,5 +58,6 @@ Public Class UCdirSelect
                 lbldir.Text &= "\"
             End If
         End If
+        FolderBrowser1.Dispose()
     End Sub
 End Class
