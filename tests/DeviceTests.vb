@@ -85,6 +85,11 @@ Public Class DeviceTests
         End Try
         Assert.Equal("ADwin is not initialized", F.ToolStripStatusLabel.Text)
         Assert.Contains("The ADwin-System is not an ADwin-Gold II-System!", Meldungen)
+        ' the driver stopped and not in the start folder: nothing is started, and the user is told so
+        F.clADwinTimer.ADwin.Stop_Process(13)
+        Meldungen = IdeStartTests.MitDialogen(Sub() F.ExAktionen(Global.ADbasic5.FHauptform.eExAction.Boot))
+        Assert.Equal("ADwin is not initialized", F.ToolStripStatusLabel.Text)
+        Assert.Contains("The ADwin-System is not initialized to communicate with the TiCo!", Meldungen)
     End Sub
 
     <Fact>

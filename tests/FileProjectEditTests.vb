@@ -140,7 +140,9 @@ Public Class FileProjectEditTests
         IdeStartTests.MitDialogen(Sub() F.NewProjectToolStripMenuItem.PerformClick(), Function(D) DialogResult.No)
         Assert.Equal(" ", P.AktuellesProjekt)
         Dim A = Datei("p1.bas", Kopf & "Event:" & vbCrLf)
-        Dim B = Datei("p2.inc", Kopf & "Dim y As Long" & vbCrLf)
+        ' p2.inc lies in a folder beside the project's, whose name starts as the project folder's does
+        IO.Directory.CreateDirectory(Ordner & "2")
+        Dim B = IO.Path.GetFullPath(Datei(IO.Path.Combine("..", "FileProjectEditTests2", "p2.inc"), Kopf & "Dim y As Long" & vbCrLf))
         Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(A)
         F.AddToToolStripMenuItem.PerformClick()
         Global.ADbasic5.My.MyProject.Forms.FDatei.Datei_Typabhaengig_Oeffnen(B)
@@ -151,6 +153,7 @@ Public Class FileProjectEditTests
         Dim Tbp = IO.Path.Combine(Ordner, "proj.tbp")
         IdeStartTests.MitDialogen(Sub() F.SaveProjectToolStripMenuItem.PerformClick(), Function(D) Waehlen(D, Tbp))
         Assert.StartsWith("TiCoBasic Project File 1002000", IO.File.ReadAllText(Tbp))
+        Assert.Contains(Ordner & "2", IO.File.ReadAllText(Tbp))
         Assert.False(P.ProjektWurdeGeaendert)
         ' Remove the second entry from the Project window's context menu
         LV.Items(1).Selected = True
@@ -292,6 +295,12 @@ Public Class FileProjectEditTests
         Assert.Equal("", S1.Text)
         F.ToolStripMenuItemPaste.PerformClick()
         Assert.Equal(Text, S1.Text)
+        ' the Edit menu opened over the Project window greys Find and Go To; closed, their shortcuts work again
+        F.ActiveControl = CType(Glied(Global.ADbasic5.My.MyProject.Forms.FProject, "ListView"), Control)
+        F.EditMenu.ShowDropDown()
+        Assert.False(F.FindToolStripMenuItem.Enabled)
+        F.EditMenu.HideDropDown()
+        Assert.True(F.FindToolStripMenuItem.Enabled AndAlso F.ActionGotoLine.Enabled)
         ' toggle folding collapses the Function block
         F.TSBToggleOutlining.PerformClick()
         Dim Bereiche As New ArrayList

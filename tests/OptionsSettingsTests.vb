@@ -65,15 +65,21 @@ Public Class OptionsSettingsTests
                                                                    Return If(R Is Nothing, Nothing, R.GetValueNames().ToDictionary(Function(n) n, Function(n) R.GetValue(n)))
                                                                End Using
                                                            End Function)
+        Dim SyntaxSichtbar As Boolean
         Try
             IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Settings),
                       Function(d)
+                          ' from Syntax Colors back to its parent node: only the parent's panel shows
+                          S.TV.SelectedNode = S.TV.Nodes.Find("KEditorSyntax", True)(0)
+                          S.TV.SelectedNode = S.TV.Nodes.Find("KEditor", True)(0)
+                          SyntaxSichtbar = S.PEditorSyntax.Visible
                           S.cbShowLineNo.Checked = False
                           S.TVSyntax.SelectedNode = S.TVSyntax.Nodes.Find("K4", True)(0)
                           S.CBParserStyleColor.Text = "Red"
                           S.BOK.PerformClick()
                           Return DialogResult.None
                       End Function)
+            Assert.False(SyntaxSichtbar)
             Assert.Equal(20, E.SyntaxEdit.Gutter.Width)
             Assert.Equal(Color.Red.ToArgb(), CType(E.Parser.Scheme.LexStyles.FindLexStyle("Comments"), QWhale.Syntax.LexStyle).ForeColor.ToArgb())
             Using R = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(Pfad & "\Settings\Syntax")

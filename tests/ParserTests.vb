@@ -79,6 +79,8 @@ Public Class ParserTests
         Assert.Equal("Function Twice(x) As Float", parser.Struktur.SucheFunktionSub("Twice")(0).AsFileString())
         Dim tmp = parser.Struktur.sucheEintraege("tmp", 20)(0)
         Assert.Equal({19, 22}, {tmp.VonZeile, tmp.BisZeile})
+        ' A comment straight after the file name is not part of it.
+        Assert.Equal(New String() {"Utils.inc"}, Open({"#Include Utils.inc'helpers"}).ArrayListIncludes.ToArray())
     End Sub
 
     <Fact>
@@ -130,6 +132,9 @@ Public Class ParserTests
         Assert.Equal("19,20,21,22", MarkedLines(parser))
         parser.Unmark_ControlBlock()
         Assert.Equal("", MarkedLines(parser))
+        Dim auswahl = Open({"Event:", "SelectCase Par_1", "Case 1", "Par_2 = 1", "Case 2", "Par_2 = 2", "EndSelect"})
+        auswahl.Mark_Controlblock(4)
+        Assert.Equal("1,2,3,4,5,6", MarkedLines(auswahl))
         parser.Mark_Error(4)
         parser.Mark_Controlblock(16)
         parser.Unmark_ControlBlock()

@@ -107,6 +107,9 @@ Public Class ValdavioTests
             box.Text = "A/x42//c"
             Assert.True(box.TextValid)
             Assert.Equal(New Byte() {65, 66, 47, 99}, box.Data.All)
+            box.Text = "{a\b}"
+            Assert.Equal("{a\b}", box.Text)
+            Assert.Equal(New Byte() {123, 97, 92, 98, 125}, box.Data.All)
             box.Text = "A/xZZ"
             Assert.False(box.TextValid)
             Assert.Null(box.Data.All)
