@@ -1,4 +1,4 @@
-' Issue 9, item 5: the Process and Lib options (kept, shown in the editor's status bar, saved in the file header) and
+' The Process and Lib options (kept, shown in the editor's status bar, saved in the file header) and
 ' the Settings dialog (applied to the open editors, kept in the registry), run through FHauptform.OptionsAktionen.
 Public Class OptionsSettingsTests
 
