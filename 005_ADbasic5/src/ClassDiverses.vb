@@ -101,9 +101,9 @@ Public Class ClassFeedbackAgent
     Private Sub SendEmailThread(ByVal Msg As Net.Mail.MailMessage)
         Try
             With Msg
-                Using dummy As New Net.Mail.SmtpClient
-                    dummy.Host = ("mail.feedback.example")
-                    dummy.Send(Msg)
+                Using Client As New Net.Mail.SmtpClient
+                    Client.Host = ("mail.feedback.example")
+                    Client.Send(Msg)
                 End Using
             End With
         Catch ex As Exception

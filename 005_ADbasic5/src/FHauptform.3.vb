@@ -298,7 +298,7 @@ Partial Public Class FHauptform
                 Return False
             End If
         Else
-            Dim aaa As New ClassTiCo(clADwinTimer.ADwin)
+            Dim TiCo As New ClassTiCo(clADwinTimer.ADwin)
             Dim ProzessTyp As ClassTiCo.eTreibertyp
             If FCompilerOptions.ADwinSystem = FCompilerOptions.eADwinSystem.GoldII Then
                 ProzessTyp = ClassTiCo.eTreibertyp.Gold
@@ -308,7 +308,7 @@ Partial Public Class FHauptform
 
             ' A running driver of the wrong type is replaced only after the user agrees. Declining
             ' returns False and leaves the running driver untouched.
-            If aaa.istRichtigerProzess(ProzessTyp) = False Then
+            If TiCo.istRichtigerProzess(ProzessTyp) = False Then
                 If FrageDialog(eFrage.RichtigenTrieberLaden, "") <> Windows.Forms.DialogResult.OK Then
                     Return False
                 End If
@@ -355,7 +355,7 @@ Partial Public Class FHauptform
                 OK = False
             Else
 
-                Dim aaa As New ClassTiCo(clADwinTimer.ADwin)
+                Dim TiCo As New ClassTiCo(clADwinTimer.ADwin)
                 ' The hardware type is checked first. The running process is queried only when the
                 ' hardware matches the selected system.
                 If FCompilerOptions.ADwinSystem = FCompilerOptions.eADwinSystem.GoldII Then
@@ -363,7 +363,7 @@ Partial Public Class FHauptform
                         FalscherProzess = True
                     End If
                     If Not FalscherProzess Then
-                        If aaa.istRichtigerProzess(ClassTiCo.eTreibertyp.Gold) = False Then
+                        If TiCo.istRichtigerProzess(ClassTiCo.eTreibertyp.Gold) = False Then
                             FalscherProzess = True
                         End If
                     End If
@@ -372,7 +372,7 @@ Partial Public Class FHauptform
                         FalscherProzess = True
                     End If
                     If Not FalscherProzess Then
-                        If aaa.istRichtigerProzess(ClassTiCo.eTreibertyp.Pro) = False Then
+                        If TiCo.istRichtigerProzess(ClassTiCo.eTreibertyp.Pro) = False Then
                             FalscherProzess = True
                         End If
                     End If
@@ -393,9 +393,9 @@ Partial Public Class FHauptform
     ''' The module address must be set before Tico_Info, which fills clADwinTimer.ADwinDaten.
     ''' </summary>
     Function Lese_TiCo_Info() As Boolean
-        Dim aaa As New ClassTiCo(clADwinTimer.ADwin)
-        aaa.ModulNr = FCompilerOptions.intModulAddress
-        aaa.Tico_Info(clADwinTimer.ADwinDaten)
+        Dim TiCo As New ClassTiCo(clADwinTimer.ADwin)
+        TiCo.ModulNr = FCompilerOptions.intModulAddress
+        TiCo.Tico_Info(clADwinTimer.ADwinDaten)
     End Function
 
     Sub ExAktionen(ByVal Aktion As eExAction)
