@@ -1,4 +1,4 @@
-' The device jobs of the IDE (005) on the device stand-in: initialise, cyclic update, start/stop, delay, parameters,
+' The device jobs of the IDE (ADbasic5) on the device stand-in: initialise, cyclic update, start/stop, delay, parameters,
 ' bootloader and load bin, each through the IDE's own classes (FHauptform's actions, ClassTiCo, ClassADwinTimer and
 ' the tool windows it feeds).
 Public Class DeviceTests

@@ -1,4 +1,4 @@
-' The file, project and editing jobs of the IDE (005) run as a user runs them: through the menu items, toolbar buttons and
+' The file, project and editing jobs of the IDE (ADbasic5) run as a user runs them: through the menu items, toolbar buttons and
 ' context menus FHauptform binds to its actions, on files made here; the modal dialogs they show are answered by a timer.
 Public Class FileProjectEditTests
 

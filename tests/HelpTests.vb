@@ -1,4 +1,4 @@
-' The help jobs of the IDE (005): context help and F1 reach hhctrl.ocx (the stand-in libhhctrl.so, which writes each
+' The help jobs of the IDE (ADbasic5): context help and F1 reach hhctrl.ocx (the stand-in libhhctrl.so, which writes each
 ' call to the file named by HHCTRL_LOG) with the help file, command and topic id the IDE's own code computes.
 Public Class HelpTests
 

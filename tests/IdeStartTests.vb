@@ -1,4 +1,4 @@
-' The IDE (005) started as its users start it: the main form from the program's own start path (My.Forms, as
+' The IDE (ADbasic5) started as its users start it: the main form from the program's own start path (My.Forms, as
 ' My.MyApplication's OnCreateMainForm makes it), and the mends its start and its jobs rest on.
 Public Class IdeStartTests
 

@@ -1,4 +1,4 @@
-' Tests of the TiCoBasic parser (001 SoldeVia) on the editor stand-in, joined as the IDE's editor window joins them.
+' Tests of the TiCoBasic parser (SoldeVia.AlreVia) on the editor stand-in, joined as the IDE's editor window joins them.
 Public Class ParserTests
 
     Private Shared ReadOnly Sample As String() = {

@@ -1,4 +1,4 @@
-' Valdavio (002-004) through its own code on the adwin32 stand-in.
+' Valdavio through its own code on the adwin32 stand-in.
 Public Class ValdavioTests
 
     Private Shared ReadOnly DataDir As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ValdavioTests).Assembly.Location), "data")

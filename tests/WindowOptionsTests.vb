@@ -1,4 +1,4 @@
-' The window, options, tools and error report jobs of the IDE (005), run through its own actions
+' The window, options, tools and error report jobs of the IDE (ADbasic5), run through its own actions
 ' and dialogs on the main form as the program makes it; modal dialogs are filled and closed by a timer.
 Public Class WindowOptionsTests
 
