@@ -209,11 +209,11 @@ Partial Public Class FHauptform
                 Case eWindowAction.TileHorizontal
                     Me.LayoutMdi(Windows.Forms.MdiLayout.TileHorizontal)
                 Case eWindowAction.CloseAll
-                    Dim Formvacuum As Form
+                    Dim Fenster As Form
                     ' MdiChildren returns a new array, so closing children inside the loop does
                     ' not disturb the enumeration. Hidden children are left open.
-                    For Each Formvacuum In Me.MdiChildren
-                        If Formvacuum.Visible Then Formvacuum.Close()
+                    For Each Fenster In Me.MdiChildren
+                        If Fenster.Visible Then Fenster.Close()
                     Next
                 Case eWindowAction.ArrangeIcons
                     Me.LayoutMdi(MdiLayout.ArrangeIcons)
@@ -263,8 +263,8 @@ Partial Public Class FHauptform
         If Version <> 0 Then
             ' The boot file name comes from the processor setting, e.g. intProcessor = 11 gives
             ' "adwin11.btl" in the UCdirBTL directory.
-            Dim str As String = "adwin" & FCompilerOptions.intProcessor.ToString & ".btl"
-            clADwinTimer.ADwin.Boot(System.IO.Path.Combine(FSettings.UCdirBTL.Directory, str), 0)
+            Dim BootDateiname As String = "adwin" & FCompilerOptions.intProcessor.ToString & ".btl"
+            clADwinTimer.ADwin.Boot(System.IO.Path.Combine(FSettings.UCdirBTL.Directory, BootDateiname), 0)
         End If
         ' The names start with a backslash because they are appended directly to StartupPath,
         ' without Path.Combine.

@@ -265,7 +265,6 @@ Partial Public Class FHauptform
         Dim DateinamenIn As List(Of String)
         Dim FE As FEditorFenster
         Dim DateinameIn As String
-        Dim DateinameEndung As String = "TiCoBasic.bas"
         Dim ProjektScan As Boolean
         Dim Operationen As New ClassDateiOperationen
 
@@ -298,7 +297,7 @@ Partial Public Class FHauptform
                                 ' An unnamed BAS window is scanned from a copy in the temp folder
                                 ' named "ticobasic.bas"; its deletion is queued for the Finally
                                 ' below.
-                                DateinameIn = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, (DateinameEndung).ToLower)
+                                DateinameIn = Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, ADBASIC_TICOBASIC_BAS.ToLower)
                                 Operationen.Neue_Operation(ClassDateiOperationen.eOperation.Loeschen, DateinameIn, "")
                                 FE.Datei_SpeichernAls(DateinameIn, FE.DateiInfo.DateiTyp, False)
                                 FE.Parser.Unmark_All()
@@ -456,12 +455,12 @@ Partial Public Class FHauptform
     Public Sub LIB_Infodatei_erzeugen(ByVal Dateiname As String, ByVal Fenster As FEditorFenster)
 
         Dateiname = Path.ChangeExtension(Dateiname, Path.GetExtension(Dateiname) & "Info")
-        Dim sr As New StreamWriter(Dateiname, False, System.Text.Encoding.GetEncoding("iso8859-1"))
+        Dim sw As New StreamWriter(Dateiname, False, System.Text.Encoding.GetEncoding("iso8859-1"))
 
-        Fenster.Parser.Struktur.SchreibeLIB_Info(sr)
+        Fenster.Parser.Struktur.SchreibeLIB_Info(sw)
 
 
-        sr.Close()
+        sw.Close()
 
         ' Existiert bereits ein Offener Editor
         Dim MDIFenster As FEditorFenster
@@ -488,7 +487,6 @@ Partial Public Class FHauptform
     Public Function BinDateiErstellen(ByVal Editor As FEditorFenster, ByVal OutputLoeschen As Boolean, ByVal TypErstellung As FHauptform.eTypErstellung) As Boolean
         Dim FE As FEditorFenster
         Dim DateinameOut As String = ""
-        Dim DateinameEndung As String = "TiCoBasic.bas".ToLower
         Dim DateinameEndungOut As String = ""
         Dim DateinamenOut As List(Of String)
         Dim i As Integer
@@ -748,8 +746,7 @@ Partial Public Class FHauptform
     Private Sub ToolStripTextBoxProcessDelay_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ToolStripTextBoxProcessDelay.KeyDown
         Dim EF As FEditorFenster
         Dim value As Integer
-        ' 13 is the Enter key.
-        If e.KeyValue = 13 Then
+        If e.KeyValue = Keys.Enter Then
             EF = ActiveMdiChild
             If Not IsProcessDelayValid(EF.DateiInfo.Processnumber, value) Then
                 ' Yellow marks invalid text; SelectAll lets the next input replace it.

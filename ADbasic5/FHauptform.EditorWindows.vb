@@ -74,7 +74,7 @@ Partial Public Class FHauptform
             ActionReplace.Enabled = True
             ActionGotoLine.Enabled = True
             ActionCut.Enabled = AktivesEditorControl.Selection.CanCut
-            ActionCopy.Enabled = CType(AktivesEditorControl, SyntaxEdit).Selection.CanCopy
+            ActionCopy.Enabled = AktivesEditorControl.Selection.CanCopy
             ActionSelectAll.Enabled = AktivesEditorControl.Text <> ""
             ActionPaste.Enabled = AktivesEditorControl.Selection.CanPaste
 

@@ -416,15 +416,15 @@ Partial Public Class FHauptform
                 If EditFenster.Visible = False Then Continue For
 
                 'Prüfen ob es einen passenden Reiter gibt
-                Dim reiter As Boolean = True
+                Dim ReiterFehlt As Boolean = True
                 ' Prevents a second tab for a window that already has one.
                 For Each vorhandenerReiter As ClassExToolSTripButton In ToolStripDateien.Items
                     If vorhandenerReiter.Editorfenster Is EditFenster Then
-                        reiter = False
+                        ReiterFehlt = False
                         Exit For
                     End If
                 Next
-                If reiter Then
+                If ReiterFehlt Then
                     Dim Tab As New ClassExToolSTripButton(EditFenster)
                     If EditFenster Is Me.ActiveMdiChild Then Tab.Checked = True
                     AddHandler Tab.MouseUp, AddressOf Child_Wechsel_Click
@@ -508,7 +508,7 @@ Partial Public Class FHauptform
         ' A window that is being disposed is not activated.
         If Tab.Editorfenster.Disposing Then Exit Sub
         Me.ActivateMdiChild(Tab.Editorfenster)
-        DirectCast(sender, ClassExToolSTripButton).Editorfenster.Focus()
+        Tab.Editorfenster.Focus()
     End Sub
 
     'Ein neues Child wird aktiv

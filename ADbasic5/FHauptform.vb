@@ -137,7 +137,7 @@ Partial Public Class FHauptform
     ''' have different names, so the caller picks the form by name, and the last argument must match
     ''' that form's type.
     ''' </summary>
-    Public Declare Ansi Function HTMLHelp_BaseCall_String Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hWnd As System.IntPtr, ByVal lpHelpFile As String, ByVal uCommand As Integer, ByVal p3 As String) As Integer
+    Public Declare Ansi Function HTMLHelp_BaseCall_String Lib "hhctrl.ocx" Alias "HtmlHelpA" (ByVal hWnd As System.IntPtr, ByVal lpHelpFile As String, ByVal uCommand As Integer, ByVal dwData As String) As Integer
     ''' <summary>
     ''' Command codes of the HTML Help API, passed unchanged as uCommand, so each value must equal
     ''' the native code exactly. The S suffix makes each literal a Short, which is widened to
