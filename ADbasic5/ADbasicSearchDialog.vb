@@ -354,16 +354,17 @@ Public Class ADbasicSearchDialog
         Dim foundMatch As Match = Nothing
         Dim sOptions As SearchOptions = Options
 
-        ' i sums the counts from all editors; iDummy receives the count for one editor at a time.
-        Dim i As Integer = 0, iDummy As Integer
+        ' i sums the counts from all editors; AnzahlImEditor receives the count for one editor at
+        ' a time.
+        Dim i As Integer = 0, AnzahlImEditor As Integer
         ' A pending match selected by Find Next is replaced first, then the rest of the document.
         If (Not mySearch.FirstSearch) And (cbFindWhat.Text = saveText) And mySearch.NeedReplaceCurrent(foundMatch) Then
             If mySearch.ReplaceCurrent(cbReplaceWith.Text, sOptions, foundMatch) Then i = 1
         End If
         Dim b As Boolean = mySearch.ReplaceAll(cbFindWhat.Text, cbReplaceWith.Text, _
-                                               Options, GetExpression, iDummy, r)
+                                               Options, GetExpression, AnzahlImEditor, r)
         If b Then
-            i += iDummy
+            i += AnzahlImEditor
         End If
 
         If rbSearchAllOpen.Checked Then
@@ -377,8 +378,8 @@ Public Class ADbasicSearchDialog
                 SyntaxEditWechsel(NextSyntaxEdit)
                 RaiseEvent FoundText(Me, mySearch)
                 b = mySearch.ReplaceAll(cbFindWhat.Text, cbReplaceWith.Text, _
-                                        Options, GetExpression, iDummy, r)
-                If b Then i += iDummy
+                                        Options, GetExpression, AnzahlImEditor, r)
+                If b Then i += AnzahlImEditor
             Loop
         End If
         ' The count is shown if anything was replaced. Otherwise "not found" is shown, unless r is
@@ -441,7 +442,7 @@ Public Class ADbasicSearchDialog
         End If
     End Sub
 
-    Private Sub miBeginWord_Click(ByVal sender As Object, ByVal e As EventArgs) _
+    Private Sub miRegexToken_Click(ByVal sender As Object, ByVal e As EventArgs) _
         Handles miBeginLine.Click, miEndLine.Click, miLineBreak.Click, _
             miOneCharInSet.Click, miOneCharNotInSet.Click, miOneOrMore.Click, _
             miOr.Click, miSingleChar.Click, miTag.Click, miZeroOrMore.Click, _

@@ -92,8 +92,8 @@ Public Class ClassADTools
       If Key IsNot Nothing Then
          Try
             ' If InstallDir is missing or empty, the built-in path is kept.
-            Dim TemporaryString As String = CStr(Key.GetValue("InstallDir", ""))
-            If Not String.IsNullOrEmpty(TemporaryString) Then Pfad = TemporaryString
+            Dim InstallDir As String = CStr(Key.GetValue("InstallDir", ""))
+            If Not String.IsNullOrEmpty(InstallDir) Then Pfad = InstallDir
          Catch exc As Exception
          End Try
          Key.Close()

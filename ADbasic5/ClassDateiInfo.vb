@@ -599,7 +599,7 @@ Public Class ClassDateiInfo
     ' Rückgabe: False, wenn keine weiteren Infos vorhanden sind
     Public Function ScanneEinstellungen_ADbasic5Format(ByVal Zeile As String, ByVal Bookmarks As List(Of Integer), ByVal Foldings As List(Of Integer)) As Boolean
         Dim Teile() As String
-        Dim StrLevel As String ' Wird nur als Zwischenspeicher benutzt.
+        Dim StrEventsource As String ' Wird nur als Zwischenspeicher benutzt.
         Dim TmpBookmarks(), Bookmark, TmpFoldings(), Folding As String
 
         Try
@@ -635,21 +635,21 @@ Public Class ClassDateiInfo
                     Delay = Integer.Parse(Teile(1))
                     Exit Function
                 Case "eventsource"
-                    ' Accepts "extern" and "external". The numbers 0 to 3 must match the
+                    ' Accepts "extern" and "external". The eEventsource values must match the
                     ' writer, the status bar and the range of the Eventsource setter.
-                    StrLevel = Teile(1)
-                    Select Case StrLevel
+                    StrEventsource = Teile(1)
+                    Select Case StrEventsource
                         Case "timer"
-                            Eventsource = 0
+                            Eventsource = eEventsource.Timer
                             Exit Function
                         Case "extern", "external"
-                            Eventsource = 1
+                            Eventsource = eEventsource.External
                             Exit Function
                         Case "none"
-                            Eventsource = 2
+                            Eventsource = eEventsource.None
                             Exit Function
                         Case "master"
-                            Eventsource = 3
+                            Eventsource = eEventsource.Master
                             Exit Function
                         Case Else
                             Exit Select
@@ -763,7 +763,7 @@ Public Class ClassDateiInfo
     ''' end marker. LIB files get only the optimisation settings and the LIB flag.
     ''' </summary>
     Public Sub Einstellungen_Schreiben_ADbasic5Format(ByVal SR As StreamWriter, ByVal DateiTyp As eDateityp)
-        Dim StrLevel As String
+        Dim StrEventsource As String
 
         ' With both versions at 1 this writes "'<TiCoBasic Header, Headerversion 001.001>".
         SR.WriteLine("'<TiCoBasic Header, Headerversion " + HeaderVersion.ToString("000") + "." + HeaderKompatibilitaetsVersion.ToString("000") + ">")
@@ -789,21 +789,21 @@ Public Class ClassDateiInfo
                 Case Else
                     Schreibe_Einstellung(SR, "Process_Number", Processnumber.ToString())
                     Schreibe_Einstellung(SR, "Initial_Processdelay", Delay.ToString())
-                    StrLevel = "Timer"
+                    StrEventsource = "Timer"
                     Select Case Eventsource
-                        Case 0 ' Timer
-                            StrLevel = "Timer"
-                        Case 1 ' External
-                            StrLevel = "External"
-                        Case 2 ' None
-                            StrLevel = "None"
-                        Case 3 ' Master
-                            StrLevel = "Master"
+                        Case eEventsource.Timer
+                            StrEventsource = "Timer"
+                        Case eEventsource.External
+                            StrEventsource = "External"
+                        Case eEventsource.None
+                            StrEventsource = "None"
+                        Case eEventsource.Master
+                            StrEventsource = "Master"
                     End Select
-                    Schreibe_Einstellung(SR, "Eventsource", StrLevel)
+                    Schreibe_Einstellung(SR, "Eventsource", StrEventsource)
                     ' TiCo values are written only for External; with other sources they are
                     ' not stored in the file.
-                    If StrLevel = "External" Then
+                    If StrEventsource = "External" Then
                         Schreibe_Einstellung(SR, "External_Address", HexDezNachText(TiCoSource, TiCoSourceHex))
                         Schreibe_Einstellung(SR, "External_Mask", HexDezNachText(TiCoMask, TiCoMaskHex))
                         Schreibe_Einstellung(SR, "External_Value", HexDezNachText(TiCoValue, TiCoValueHex))
@@ -1009,13 +1009,13 @@ Public Class ClassDateiInfo
                 Case ClassDateiInfo.eDateityp.BAS
                     ' In DateiAnzeigen, da die Events noch nicht verknuepft sind
                     Select Case Eventsource
-                        Case 0 ' Timer
+                        Case eEventsource.Timer
                             .TSLEvent.Text = "Timer"
-                        Case 1
+                        Case eEventsource.External
                             .TSLEvent.Text = "External"
-                        Case 2
+                        Case eEventsource.None
                             .TSLEvent.Text = "None"
-                        Case 3
+                        Case eEventsource.Master
                             .TSLEvent.Text = "Master"
                     End Select
                     .TSLInitialDelay.Text = Delay.ToString()
@@ -1048,16 +1048,16 @@ Public Class ClassDateiInfo
     End Sub
 
     Public Function DateiNameMitPfad() As String
-        Dim Pfad As String = ""
+        Dim VollerName As String = ""
 
         ' Example: Pfad "D:\Src" and Dateiname "a.bas" give "D:\Src\a.bas". With no path the
         ' bare name is returned.
         If Me.Pfad <> "" Then
-            Pfad = Me.Pfad + Path.DirectorySeparatorChar
+            VollerName = Me.Pfad + Path.DirectorySeparatorChar
         End If
 
-        Pfad += Dateiname
+        VollerName += Dateiname
 
-        Return Pfad
+        Return VollerName
     End Function
 End Class

@@ -137,7 +137,7 @@ Public Class ClassTiCo
                 If Ergebnis(eData201.ErgebnisBefehlsNr) <> Befehl Then Return retTyp.TiCoKommunikationsError
                 If FehlerCode_Pruefen AndAlso Ergebnis(eData201.FehlerCode) <> 0 Then Return retTyp.TiCoFehlercode
                 ' Only the low 16 bits carry the version.
-                If (Ergebnis(eData201.ErgebnisTreiberVersion) And 65535) <> 3 Then Return retTyp.FalscherTreiber
+                If (Ergebnis(eData201.ErgebnisTreiberVersion) And 65535) <> AktuelleTreiberVersion Then Return retTyp.FalscherTreiber
                 Return retTyp.OK
             End If
 
@@ -185,8 +185,8 @@ Public Class ClassTiCo
     Private Function SchreibeBefehl(ByVal Befehl As eBefehle, Optional ByVal Zusatz1 As Integer = 0, Optional ByVal Zusatz2 As Integer = 0) As retTyp
         Dim temp(20) As Integer
 
-        temp(1) = ModulNr
-        temp(2) = 1
+        temp(eData202.ModuleNr) = ModulNr
+        temp(eData202.TiCoNr) = 1
         temp(eData202.Befehl) = Befehl
         temp(eData202.Zusatz1) = Zusatz1
         temp(eData202.Zusatz2) = Zusatz2

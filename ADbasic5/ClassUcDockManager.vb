@@ -24,7 +24,7 @@ Public Class ClassUcDockManager
             New Point(CInt(r.Width) - 1, CInt(r.Height) - 3), _
             New Point(CInt(r.Width) - 3, CInt(r.Height) - 1), _
             New Point(0, CInt(r.Height) - 1)}
-            If CType(e.Item, ToolStripButton).Selected Then e.Item.BackColor = SystemColors.ControlLightLight : e.Graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(Point.Empty, e.Item.Size)) '' マウスオーバによって選択された場合は明度の高い色にする
+            If e.Item.Selected Then e.Item.BackColor = SystemColors.ControlLightLight : e.Graphics.FillRectangle(SystemBrushes.ControlLightLight, New Rectangle(Point.Empty, e.Item.Size)) '' マウスオーバによって選択された場合は明度の高い色にする
             e.Graphics.DrawLines(SystemPens.ControlDark, p)
         End Sub
     End Class
@@ -183,7 +183,7 @@ Public Class ClassUcDockManager
         ' them. Docken changes this list, so the loop must be left right after the call, or the
         ' enumeration would throw.
         For Each F As FrmMuster In ClaFensterListeUnten
-            If F.TsmiEindockenOben Is CType(sender, ToolStripMenuItem) Then
+            If F.TsmiEindockenOben Is sender Then
                 Docken(F, enuDockTyp.Oben)
                 Exit Sub
             End If
@@ -193,7 +193,7 @@ Public Class ClassUcDockManager
         ' Mirror of TBOben_Click: "dock bottom" is enabled only for top windows, and the loop is
         ' left after Docken changes the list.
         For Each F As FrmMuster In ClaFensterListeOben
-            If F.TsmiEindockenUnten Is CType(sender, ToolStripMenuItem) Then
+            If F.TsmiEindockenUnten Is sender Then
                 Docken(F, enuDockTyp.Unten)
                 Exit Sub
             End If

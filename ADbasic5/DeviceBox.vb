@@ -62,12 +62,12 @@ Public Class DeviceBox
         intdevice = 0
         ' The first call passes a single variable only to learn the device count; a result of 1
         ' means success, and any other value leaves the list empty.
-        Dim starterror As Integer = Get_Known_Deviceno(intdevice, Anzahl)
-        If starterror = 1 Then
+        Dim Ergebnis As Integer = Get_Known_Deviceno(intdevice, Anzahl)
+        If Ergebnis = 1 Then
             ReDim adressen(Anzahl - 1)
             ' Passing the first element ByRef hands the native call the start of the array, so it
             ' can write all Anzahl addresses into it.
-            starterror = Get_Known_Deviceno(adressen(0), Anzahl)
+            Ergebnis = Get_Known_Deviceno(adressen(0), Anzahl)
             ' Sorted so devices appear in ascending number order and SelectedIndex 0 in init picks
             ' the lowest one.
             Array.Sort(adressen)

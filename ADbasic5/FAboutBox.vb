@@ -45,7 +45,7 @@ Public NotInheritable Class FAboutBox
         Me.LabelLicense.Text = "Licensed by: " & FLizenz.Lizenzkey.Substring(0, 8)
     End Sub
 
-    Private Sub FCompilerOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
+    Private Sub FAboutBox_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles MyBase.HelpRequested
         FHauptform.FensterHilfe_Aufrufen(131172)
     End Sub
 End Class

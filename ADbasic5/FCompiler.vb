@@ -279,13 +279,11 @@ Public Class FCompiler
             Me.Show()
 
             'Wenn die Argument-Zeile zu lange ist kommt man mit einer *.mak datei weiter
-            Dim Laenge As Integer
             Dim Makedatei As String
 
-            Laenge = TiCoOptionen.Length
             ' Options longer than 200 characters are written to a make file in the temp folder and
             ' passed as /MAKE"path".
-            If Laenge > 200 Then
+            If TiCoOptionen.Length > 200 Then
 
                 Makedatei = System.IO.Path.Combine(My.Computer.FileSystem.SpecialDirectories.Temp, "Make1.mak")
 

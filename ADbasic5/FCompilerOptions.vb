@@ -36,11 +36,11 @@ Public Class FCompilerOptions
         Try
             LoadRegistryCompSettings()
             ComboBoxProcessor.SelectedIndex = ComboBoxProcessor.FindString("T" + intProcessor.ToString)
-            If intADwinSystem = 5000 Then
+            If intADwinSystem = eADwinSystem.GoldII Then
                 ' Setting Text on a DropDownList selects the item and fires SelectedIndexChanged.
                 ' That replaces the processor list and enables the module box only for Pro II.
                 ComboBoxSystem.Text = "ADwin-Gold II"
-            ElseIf intADwinSystem = 6000 Then
+            ElseIf intADwinSystem = eADwinSystem.ProII Then
                 ComboBoxSystem.Text = "ADwin-Pro II"
             End If
             CheckBoxDoNotUse.Checked = blnDoNotUseDevice

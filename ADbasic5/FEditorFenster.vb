@@ -118,7 +118,7 @@ Public Class FEditorFenster
 
         If wirdSichtbar Then
 
-            Parser.Options = CType(SyntaxOptions.PasteSmartIndent, SyntaxOptions)
+            Parser.Options = SyntaxOptions.PasteSmartIndent
 
             SyntaxEdit.Printing.Header.FontColor = Color.Black
             SyntaxEdit.Printing.Footer.FontColor = Color.Black

@@ -9,7 +9,7 @@ Public Class FPar
         PAR
         FPAR
     End Enum
-    Public Enum eDateiTypXB
+    Public Enum eBenutzung
         NICHT_EINGEBUNDEN = 0
         IN_DIESEM_FILE = 1
         IN_ANDEREM_FILE = 2
@@ -32,7 +32,7 @@ Public Class FPar
     ''' </summary>
     Private Par_Hexanzeige(80) As Boolean 'Speicher für die Anzeige Hex oder Dec
     ''' <summary>
-    ''' Holds eDateiTypXB values per parameter, index i + 1 for grid row i; Benutzung_Berechnen
+    ''' Holds eBenutzung values per parameter, index i + 1 for grid row i; Benutzung_Berechnen
     ''' fills only indexes 1 to 80.
     ''' </summary>
     Public Par_Benutzung(80) As Int32
@@ -105,13 +105,13 @@ Public Class FPar
 
                 For Each ProjektEintrag2 In FProject.ClassProjektEintrag.ProjektEintraege
                     ' Reset for each entry so only the entry of the open file gets IN_DIESEM_FILE.
-                    aktVal = eDateiTypXB.IN_ANDEREM_FILE
+                    aktVal = eBenutzung.IN_ANDEREM_FILE
 
                     If InclusiveFile Then
-                        aktVal = eDateiTypXB.IN_ANDEREM_FILE
+                        aktVal = eBenutzung.IN_ANDEREM_FILE
                     ElseIf ProjektEintrag2 Is ProjektEintrag Then
                         'Hier handelt es sich um die selben Projekt Einträge
-                        aktVal = eDateiTypXB.IN_DIESEM_FILE
+                        aktVal = eBenutzung.IN_DIESEM_FILE
                     End If
 
                     For i = 1 To Par_Benutzung.GetLength(0) - 1
@@ -127,7 +127,7 @@ Public Class FPar
                 ' it as this file.
                 For i = 1 To Par_Benutzung.GetLength(0) - 1
                     If Editorfenster.Par_Benutzung(i) Then
-                        Par_Benutzung(i) = eDateiTypXB.IN_DIESEM_FILE
+                        Par_Benutzung(i) = eBenutzung.IN_DIESEM_FILE
                     End If
                 Next i
             End If
@@ -297,13 +297,13 @@ Public Class FPar
             End If
 
             Select Case benutzung
-                Case eDateiTypXB.NICHT_EINGEBUNDEN
+                Case eBenutzung.NICHT_EINGEBUNDEN
                     farbe = FarbeEnabled
-                Case eDateiTypXB.IN_DIESEM_FILE
+                Case eBenutzung.IN_DIESEM_FILE
                     farbe = FarbeInDiesemFile
-                Case eDateiTypXB.IN_ANDEREM_FILE
+                Case eBenutzung.IN_ANDEREM_FILE
                     farbe = FarbeInAnderenFiles
-                Case eDateiTypXB.IN_DIESEM_UND_ANDEREM_FILE
+                Case eBenutzung.IN_DIESEM_UND_ANDEREM_FILE
                     farbe = FarbeInDiesemUndAnderemFile
             End Select
         End If

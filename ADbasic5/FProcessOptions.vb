@@ -237,7 +237,7 @@ Public Class FProcessOptions
 
     End Sub
 
-    Private Sub FCompilerOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
+    Private Sub FProcessOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
         FHauptform.FensterHilfe_Aufrufen(131178)
 
     End Sub

@@ -343,8 +343,7 @@ Public Class FProject
     End Sub
 
     Private Sub ListView1_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles ListView.KeyDown
-        ' 46 is the Delete key code.
-        If e.KeyValue = 46 Then
+        If e.KeyValue = Keys.Delete Then
             DeleteSelectedEntry()
         End If
     End Sub
@@ -572,8 +571,7 @@ Public Class FProject
                 If strProjektPfad.Length <= Pfad.Length Then
                     If Pfad.Substring(0, strProjektPfad.Length).ToUpper = strProjektPfad.ToUpper AndAlso _
                        (Pfad.Length = strProjektPfad.Length OrElse Pfad(strProjektPfad.Length) = IO.Path.DirectorySeparatorChar) Then
-                        Dim strUnterPfad As String = "." & Pfad.Substring(strProjektPfad.Length)
-                        strNeuerPfad = strUnterPfad
+                        strNeuerPfad = "." & Pfad.Substring(strProjektPfad.Length)
                     End If
                 End If
             End If

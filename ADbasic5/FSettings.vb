@@ -87,7 +87,7 @@ Public Class FSettings
     End Sub
 #End Region
 
-    Private Sub FOptionen_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub FSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Load
 
         Init_Panels()
         Init_Syntax()
@@ -365,8 +365,7 @@ Public Class FSettings
     Private Sub BParserStyleDefault_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BParserStyleDefault.Click
 
 
-        Dim AP As New SoldeVia.AlreVia.SoldeVia
-        Parser.LoadStylesFrom(AP)
+        Parser.LoadStylesFrom(New SoldeVia.AlreVia.SoldeVia)
 
         ' The handler is rerun so that the controls show the restored style of the selected node.
         TVSyntax_AfterSelect(TVSyntax, New TreeViewEventArgs(TVSyntax.SelectedNode))
@@ -396,15 +395,15 @@ Public Class FSettings
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub setzeEditoreinstellungen(ByVal SyntaxEdit As QWhale.Editor.SyntaxEdit, ByVal Showwindow As Boolean)
-        Dim AP As SoldeVia.AlreVia.SoldeVia
+        Dim EditorParser As SoldeVia.AlreVia.SoldeVia
         ' The editor's Lexer must be an SoldeVia, otherwise this cast throws.
-        AP = CType(SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia)
+        EditorParser = CType(SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia)
 
 
-        AP.DisableParsing = Not CBEnableParsingDeclarations.Checked
+        EditorParser.DisableParsing = Not CBEnableParsingDeclarations.Checked
 
         If Showwindow Then
-            AP.AutoIndent = CBAutoindent.Checked
+            EditorParser.AutoIndent = CBAutoindent.Checked
             ' Only the first tab stop and the first column marker are set.
             SyntaxEdit.Lines.TabStops(0) = Integer.Parse(cobTabSize.Text)
             SyntaxEdit.Gutter.Options = IIf(cbShowLineNo.Checked, SyntaxEdit.Gutter.Options Or QWhale.Editor.GutterOptions.PaintLineNumbers, SyntaxEdit.Gutter.Options And Not QWhale.Editor.GutterOptions.PaintLineNumbers)
@@ -414,20 +413,20 @@ Public Class FSettings
             SyntaxEdit.EditMargin.ColumnsVisible = cbColumnMarkVisible.Checked
             SyntaxEdit.EditMargin.ColumnPositions(0) = Convert.ToInt32(udColumnMarkPos.Value)
             ' This copies the dialog's working styles into the editor's own parser.
-            AP.LoadStylesFrom(Parser)
+            EditorParser.LoadStylesFrom(Parser)
 
-            AP.IndentInitEventFinish = CBIndentSections.Checked
+            EditorParser.IndentInitEventFinish = CBIndentSections.Checked
             SyntaxEdit.Refresh()
             SyntaxEdit.Selection.SmartFormatDocument()
         Else
             ' With Showwindow False, autoindent, the gutter and the column marker are switched
             ' off. Tab stops and styles are left as they are.
-            AP.AutoIndent = False
+            EditorParser.AutoIndent = False
             SyntaxEdit.Gutter.Options = 0
             SyntaxEdit.EditMargin.ColumnsVisible = False
         End If
 
-        CType(SyntaxEdit.Lexer, SoldeVia.AlreVia.SoldeVia).Anzeige_Aktualisieren()
+        EditorParser.Anzeige_Aktualisieren()
     End Sub
 #End Region
 
@@ -568,7 +567,7 @@ Public Class FSettings
         If Bold Then Style.FontStyle = Style.FontStyle Or FontStyle.Bold
         If Italic Then Style.FontStyle = Style.FontStyle Or FontStyle.Italic
     End Sub
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BParserStyleADbasic4.Click
+    Private Sub BParserStyleADbasic4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BParserStyleADbasic4.Click
         Style_Setzen("Standard Text", "ControlText", False, False)
         Style_Setzen("Numbers", "ControlText", False, False)
         Style_Setzen("Reserved Keywords", "DarkRed", True, False)
@@ -588,7 +587,7 @@ Public Class FSettings
         SyntaxEdit.Refresh()
     End Sub
 
-    Private Sub CBDisableParsing_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CBEnableParsingDeclarations.CheckedChanged
+    Private Sub CBEnableParsingDeclarations_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CBEnableParsingDeclarations.CheckedChanged
         ' Turning parsing off forces autoindent off and disables it. Turning parsing back on does
         ' not restore the check.
         If Not CBEnableParsingDeclarations.Checked Then CBAutoindent.Checked = False
@@ -602,7 +601,7 @@ Public Class FSettings
     End Sub
 
   
-    Private Sub FCompilerOptions_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
+    Private Sub FSettings_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
         ' This is used when no node is selected or the node name is not listed; it is the same
         ' context as the general editor page.
         Dim HelpKontext As Integer = 131252

@@ -222,7 +222,7 @@ Public Class FShowDeclarations
     End Sub
 
     Public Sub Anzeigen()
-        If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = CType(FormWindowState.Normal, FormWindowState)
+        If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = FormWindowState.Normal
         Me.Owner = FHauptform
         Me.Show()
         Me.doUpdate()

@@ -12,7 +12,7 @@ Public Class UCDebugFenster
         e.Graphics.DrawString(lblHeader.Text, lblHeader.Font, Brushes.Red, 2, 0)
     End Sub
 
-    Private Sub UCOutputFenster_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub UCDebugFenster_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         ' Replaces the designer height of 150 with 60 when the control loads.
         Me.Height = DefaultHoehe
     End Sub

@@ -53,10 +53,8 @@ Public Class UCOutputFenster
             Z = Zeile.IndexOf(S)
             If Z > 0 Then
                 i = Zeile.LastIndexOf(" ")
-                Dim In2 As Integer
                 Try
-                    In2 = CInt(Zeile.Substring(Z + S.Length).Trim)
-                    Nummer = In2
+                    Nummer = CInt(Zeile.Substring(Z + S.Length).Trim)
                 Catch ex As Exception
                     Continue For
                 End Try

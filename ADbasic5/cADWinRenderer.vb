@@ -48,7 +48,7 @@ Public Class cADwinRendererKopf
 
         Dim b As ClassExToolSTripButton = CType(e.Item, ClassExToolSTripButton)
 
-        If Not CType(e.Item, ToolStripButton).IsOnOverflow Then
+        If Not b.IsOnOverflow Then
             ' Tab outline with a slanted upper-left corner. For height 25 it runs (0,25), (0,13),
             ' (7,6), (12,1). Below height 19 the slant point goes above the top edge.
             Dim ptz As Point() = {New Point(0, myH), New Point(0, myH - 12), New Point(7, myH - 19), New Point(12, 1), New Point(CInt(r.Width) - 3, 1), New Point(CInt(r.Width) - 1, 3), New Point(CInt(r.Width) - 1, r.Height)}
