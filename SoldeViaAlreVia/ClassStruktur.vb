@@ -389,8 +389,7 @@ Public Class ClassStruktur
         Return Nothing
     End Function
     Public Sub FillParameterInfo(ByVal members As AlreViaParameterInfo, ByVal Text As String, ByVal Parameterindex As Integer, ByVal Zeile As Integer)
-        Dim Name As String = Text
-        Dim listcs As List(Of ClassStrukturEintrag) = SucheFunktionSub(Name)
+        Dim listcs As List(Of ClassStrukturEintrag) = SucheFunktionSub(Text)
         If listcs Is Nothing Then Exit Sub
         For Each cs As ClassStrukturEintrag In listcs
             If cs.Hide Then Continue For
@@ -575,15 +574,15 @@ Public Class ClassStruktur
                     Dim item As System.Windows.Forms.ListViewItem.ListViewSubItem = l.SubItems.Add(cs.Name)
                     item.Tag = cs.AsInsertString
                     l.SubItems.Add(cs.AsFileString)
-                    Dim iplus As Boolean = True
+                    Dim zeigeZeilenNr As Boolean = True
                     ' The line number is shown only for ZeilenNr above zero, and for a system
                     ' include only when AlleZeilennummern is set.
                     If cs.ZeilenNr > 0 Then
-                        iplus = AlleZeilennummern Or Not isSystemInclude
+                        zeigeZeilenNr = AlleZeilennummern Or Not isSystemInclude
                     Else
-                        iplus = False
+                        zeigeZeilenNr = False
                     End If
-                    l.SubItems.Add(IIf(iplus, cs.ZeilenNr.ToString, ""))
+                    l.SubItems.Add(IIf(zeigeZeilenNr, cs.ZeilenNr.ToString, ""))
                     l.ToolTipText = cs.AsFileString
                 Next
             Next

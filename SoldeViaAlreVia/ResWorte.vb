@@ -148,13 +148,13 @@ Friend Class classHTGlobaleVariablen
         ' gives 105 and data_12 gives 1012.
         For tmpInt = 1 To 80
 
-            _Hashtable.Add("par_" & CStr(tmpInt), CInt(tmpInt))
-            _Hashtable.Add("fpar_" & CStr(tmpInt), CInt(tmpInt + 100))
+            _Hashtable.Add("par_" & CStr(tmpInt), tmpInt)
+            _Hashtable.Add("fpar_" & CStr(tmpInt), tmpInt + 100)
         Next
 
         For tmpInt = 1 To 200
 
-            _Hashtable.Add("data_" & CStr(tmpInt), CInt(tmpInt + 1000))
+            _Hashtable.Add("data_" & CStr(tmpInt), tmpInt + 1000)
         Next
     End Sub
 End Class
@@ -286,12 +286,12 @@ Friend Class classHTGlobaleVariablenTiCo
         ' here 1001 to 1016. The range 101 to 180 is never returned.
         For tmpInt = 1 To 80
 
-            _Hashtable.Add("par_" & CStr(tmpInt), CInt(tmpInt))
+            _Hashtable.Add("par_" & CStr(tmpInt), tmpInt)
         Next
 
         For tmpInt = 1 To 16
 
-            _Hashtable.Add("data_" & CStr(tmpInt), CInt(tmpInt + 1000))
+            _Hashtable.Add("data_" & CStr(tmpInt), tmpInt + 1000)
         Next
     End Sub
 End Class

@@ -342,7 +342,7 @@ Public Class SoldeVia
         End If
     End Sub
 
-    Private isIncludeZeile As Integer = -1
+    Private IncludeZeile As Integer = -1
 
     Public IncludeStrukturListe As New List(Of ClassStruktur)
 
@@ -421,18 +421,18 @@ Public Class SoldeVia
         'Lexer erzeugen
 
         'Hinzufügen der LexerProc
-        RegisterLexerProc(0, AddressOf LexLeerzeichen)
+        RegisterLexerProc(stateNormal, AddressOf LexLeerzeichen)
         ' The colon among these symbols separates statements and ends Dim and Define parsing.
-        RegisterLexerProc(0, "()[].,:+-=*/<>".ToCharArray, AddressOf LexSymbole)
+        RegisterLexerProc(stateNormal, "()[].,:+-=*/<>".ToCharArray, AddressOf LexSymbole)
 
-        RegisterLexerProc(0, "a"c, "z"c, AddressOf LexReservierteWorte)
-        RegisterLexerProc(0, "A"c, "Z"c, AddressOf LexReservierteWorte)
-        RegisterLexerProc(0, "_"c, AddressOf LexReservierteWorte)
-        RegisterLexerProc(0, "#"c, AddressOf LexDirektiven)
-        RegisterLexerProc(0, "0"c, "9"c, AddressOf LexZahlen)
-        RegisterLexerProc(0, """"c, AddressOf LexStrings)
-        RegisterLexerProc(0, New Char() {"'"c, "r"c, "R"c}, AddressOf LexKommentare)
-        RegisterLexerProc(0, "?".ToCharArray, AddressOf LexTraceSymbol)
+        RegisterLexerProc(stateNormal, "a"c, "z"c, AddressOf LexReservierteWorte)
+        RegisterLexerProc(stateNormal, "A"c, "Z"c, AddressOf LexReservierteWorte)
+        RegisterLexerProc(stateNormal, "_"c, AddressOf LexReservierteWorte)
+        RegisterLexerProc(stateNormal, "#"c, AddressOf LexDirektiven)
+        RegisterLexerProc(stateNormal, "0"c, "9"c, AddressOf LexZahlen)
+        RegisterLexerProc(stateNormal, """"c, AddressOf LexStrings)
+        RegisterLexerProc(stateNormal, New Char() {"'"c, "r"c, "R"c}, AddressOf LexKommentare)
+        RegisterLexerProc(stateNormal, "?".ToCharArray, AddressOf LexTraceSymbol)
         InitializeComponent()
     End Sub
     Protected Overrides Sub InitLanguage()
@@ -474,14 +474,14 @@ Public Class SoldeVia
         ' Es gibt zwei Kommentarformen: Alle Texte nach einem ' werden als
         ' Kommentatar interpretiert.
         Dim aktuellesZeichen As Char = source.Chars(currentPos)
-        Dim Eof As Integer = source.Length
+        Dim ZeilenLaenge As Integer = source.Length
         Dim RemPos As Integer
-        Dim SemikolonPos As Integer
+        Dim DoppelpunktPos As Integer
 
         If aktuellesZeichen = "'"c Then
-            ' Eof + 1 puts the position past the end of the line, so the apostrophe and everything
-            ' after it form one Rem token.
-            currentPos = Eof + 1
+            ' ZeilenLaenge + 1 puts the position past the end of the line, so the apostrophe and
+            ' everything after it form one Rem token.
+            currentPos = ZeilenLaenge + 1
             Return ADLexerToken.[Rem]
         Else
             RemPos = currentPos
@@ -490,17 +490,17 @@ Public Class SoldeVia
                 ' Here rem begins the trimmed line. The rest of the line is comment unless a colon
                 ' follows the word directly; in that case the token covers just "rem".
                 If source.ToLower.Trim.IndexOf("rem") = 0 Then
-                    SemikolonPos = source.IndexOf(":"c, RemPos + 3)
-                    If SemikolonPos <> currentPos Then currentPos = Eof + 1
+                    DoppelpunktPos = source.IndexOf(":"c, RemPos + 3)
+                    If DoppelpunktPos <> currentPos Then currentPos = ZeilenLaenge + 1
 
                 Else
                     ' A rem later in the line stops at the next colon after it, which is then read
                     ' as a statement separator. Without a colon it runs to the end of the line.
-                    SemikolonPos = source.IndexOf(":"c, RemPos + 3)
-                    If SemikolonPos > RemPos Then
-                        currentPos = SemikolonPos
+                    DoppelpunktPos = source.IndexOf(":"c, RemPos + 3)
+                    If DoppelpunktPos > RemPos Then
+                        currentPos = DoppelpunktPos
                     Else
-                        currentPos = Eof + 1
+                        currentPos = ZeilenLaenge + 1
 
                     End If
                 End If
@@ -535,7 +535,7 @@ Public Class SoldeVia
             ' import arms doLexInclude for the rest of this line; the keyword itself is still
             ' styled as a reserved word.
             If Position = ADLexerToken.import Then
-                Me.isIncludeZeile = Me.CurrentPosition.Y
+                Me.IncludeZeile = Me.CurrentPosition.Y
                 LexInclude = AddressOf doLexInclude
 
                 Return ADLexerToken.ReserviertesWort
@@ -582,7 +582,7 @@ Public Class SoldeVia
         LexInclude = AddressOf doLexIncludeLeer
 
         Try
-            If Me.isIncludeZeile = Me.CurrentPosition.Y Then
+            If Me.IncludeZeile = Me.CurrentPosition.Y Then
 
                 KommentarPosition = source.IndexOf("'"c)
                 If KommentarPosition > currentPos Then
@@ -623,7 +623,7 @@ Public Class SoldeVia
         If classHTCompilerDirektiven.inTable(TokenString, Position) = True Then
 
             If Position = ADLexerToken.include Then
-                Me.isIncludeZeile = Me.CurrentPosition.Y
+                Me.IncludeZeile = Me.CurrentPosition.Y
                 LexInclude = AddressOf doLexInclude
             End If
 
@@ -642,7 +642,7 @@ Public Class SoldeVia
     ''' </summary>
     Public Function LexZahlen() As Integer
         Dim aktuellesZeichen As Char
-        Dim Eof As Integer
+        Dim ZeilenLaenge As Integer
         Dim Position As Integer
         Dim NumText As String
 
@@ -680,9 +680,9 @@ Public Class SoldeVia
         ' A comma inside the number text makes the token plain text.
         If NumText.IndexOf(",") >= 0 Then Return ADLexerToken.NormalerText
 
-        Eof = source.Length
+        ZeilenLaenge = source.Length
 
-        If Me.currentPos < Eof Then
+        If Me.currentPos < ZeilenLaenge Then
             aktuellesZeichen = source.Chars(currentPos)
 
             ' The exponent is taken only if a digit follows the e and its optional sign. Otherwise
@@ -690,13 +690,13 @@ Public Class SoldeVia
             If aktuellesZeichen = "E"c Or aktuellesZeichen = "e"c Then
                 Position = currentPos + 1
                 NumText &= aktuellesZeichen
-                If Position < Eof Then
+                If Position < ZeilenLaenge Then
                     aktuellesZeichen = source.Chars(Position)
                     If aktuellesZeichen = "+"c Or aktuellesZeichen = "-"c Then
                         Position += 1
                     End If
                 End If
-                If Position < Eof Then
+                If Position < ZeilenLaenge Then
                     aktuellesZeichen = source.Chars(Position)
                     If aktuellesZeichen >= "0"c And aktuellesZeichen <= "9"c Then
                         currentPos = Position
@@ -749,7 +749,7 @@ Public Class SoldeVia
         ' Indexes 0 to 46 cover ADLexerToken up to endasm. Members without an assignment below,
         ' such as import, keep the default 0, which is AlreviaStyles.Leerzeichen. The table is
         ' Shared, so it is filled once for all instances.
-        ReDim Stylestable(46)
+        ReDim Stylestable(ADLexerToken.endasm)
 
 
         Stylestable(ADLexerToken.Sub) = AlreviaStyles.ReservierteWorte
@@ -1152,7 +1152,6 @@ Public Class SoldeVia
         Dim EintragsListe As New List(Of ClassStruktur.ClassStrukturEintrag)
 
         Dim akt As ClassStruktur.ClassStrukturEintrag = Nothing
-        Dim isbool As Boolean = False
         Dim RecStep As eStrukturStep = eStrukturStep.Namen
         While Not Eof
             MoveNext()
@@ -1306,7 +1305,6 @@ Public Class SoldeVia
     Public Function ParseSubDeclaration() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim RecStep As eStrukturStep
-        Dim isbool As Boolean = False
         Dim ParameterString As String = ""
         Dim isArray As Boolean = False
 
@@ -1384,7 +1382,6 @@ Public Class SoldeVia
     Public Function ParseLibSubDeclaration() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim RecStep As eStrukturStep
-        Dim isbool As Boolean = False
         Dim ParameterString As String = ""
         Dim isArray As Boolean = False
 
@@ -1501,7 +1498,6 @@ Public Class SoldeVia
     Public Function ParseFunctionDeclaration() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim RecStep As eStrukturStep
-        Dim isbool As Boolean = False
         Dim ParameterString As String = ""
         Dim isArray As Boolean = False
         ClStrukturEintrag = New ClassStruktur.ClassStrukturEintrag("", ClassStruktur.eStrukturEintragTyp.Function, EintragsPos.Y + 1, False)
@@ -1637,7 +1633,6 @@ Public Class SoldeVia
     Public Function ParseLibFunctionDeclaration() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim RecStep As eStrukturStep
-        Dim isbool As Boolean = False
         Dim ParameterString As String = ""
         Dim isArray As Boolean = False
         ClStrukturEintrag = New ClassStruktur.ClassStrukturEintrag("", ClassStruktur.eStrukturEintragTyp.Function, EintragsPos.Y + 1, True)
@@ -1727,7 +1722,6 @@ Public Class SoldeVia
         Dim ZielStruktur As ClassStruktur.ClassStrukturEintrag = Nothing
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim RecStep As eStrukturStep
-        Dim isbool As Boolean = False
         Dim Wert As String = ""
 
         RecStep = eStrukturStep.Namen
@@ -1788,7 +1782,6 @@ Public Class SoldeVia
     ''' </summary>
     Public Function ParseIncludeDeclaration() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
-        Dim isbool As Boolean = False
 
 
         While Not Me.Eof
@@ -1810,7 +1803,6 @@ Public Class SoldeVia
     Public Function ParseCompilerDirectiveIf() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim RecStep As eStrukturStep
-        Dim isbool As Boolean = False
         RecStep = eStrukturStep.Prozessor
         While Not Eof
 
@@ -1873,28 +1865,28 @@ Public Class SoldeVia
     Public Function ParseCompilerDirectiveElse() As Boolean
         Dim EintragsPos As Drawing.Point = Me.CurrentPosition
         Dim Prozessoren As String = ""
-        Dim NeueProzessboed As String = ""
+        Dim NeueProzessoren As String = ""
 
         If Not DefineProzessorStack.Count = 0 Then Prozessoren = DefineProzessorStack.Peek
         Select Case Prozessoren
 
             Case "TR"
-                NeueProzessboed = "T9 T10 T11"
+                NeueProzessoren = "T9 T10 T11"
 
             Case "T9"
-                NeueProzessboed = "TR T10 T11"
+                NeueProzessoren = "TR T10 T11"
             Case "T10"
-                NeueProzessboed = "TR T9 T11"
+                NeueProzessoren = "TR T9 T11"
             Case "T9 T10"
-                NeueProzessboed = "TR T11"
+                NeueProzessoren = "TR T11"
 
             Case "T11"
-                NeueProzessboed = "TR T9 T10"
+                NeueProzessoren = "TR T9 T10"
 
         End Select
-        If NeueProzessboed <> "" Then
+        If NeueProzessoren <> "" Then
             DefineProzessorStack.Pop()
-            DefineProzessorStack.Push(NeueProzessboed)
+            DefineProzessorStack.Push(NeueProzessoren)
 
         End If
 
@@ -2112,7 +2104,6 @@ Public Class SoldeVia
         Dim Indent As Integer = 0
         Dim asmmode As Boolean = False
         Dim LastY As Integer = -1
-        Dim StartZeitStandn As Date = Now
         ReDim Indents(Zeilenanzahl - 1)
 
         ' Shared across all parser instances. It starts True on each pass and is recomputed after

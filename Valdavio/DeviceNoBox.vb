@@ -336,7 +336,7 @@ Partial Public Class DeviceNoBox
       ' No selection is cached as -1, which matches the placeholder, so a repeated empty device
       ' list restores it without an exception.
       If (IsNothing(MyBase.SelectedValue)) Then
-        cachedDeviceNumber = -1
+        cachedDeviceNumber = DefaultDeviceNo
       Else
         cachedDeviceNumber = CInt(MyBase.SelectedValue)
       End If
@@ -450,7 +450,7 @@ Partial Public Class DeviceNoBox
       'Daten vorbereiten
       itemDeviceNumber = DirectCast(MyBase.Items(e.Index), DeviceNumber)
 
-      If (itemDeviceNumber.DeviceNo = -1) Then
+      If (itemDeviceNumber.DeviceNo = DefaultDeviceNo) Then
 
         deviceNoText = "- "
 

@@ -62,7 +62,7 @@ Public Class RichTextBoxAscii
     Private Sub DataToText(ByVal sender As Object, ByVal e As NewDataAddedEventArgs)
         Dim NewText As String = Nothing
         For i As Integer = 0 To e.NewData.Length - 1
-            Select Case CByte(e.NewData(i))
+            Select Case e.NewData(i)
                 Case 47
                     NewText &= "//"
                 Case 32 To 46, 48 To 127
@@ -83,14 +83,14 @@ Public Class RichTextBoxAscii
     End Function
 
     Public Sub ParseText()
-        Dim Property_Changed As Boolean
+        Dim ZeichenFertig As Boolean
         Dim pos_saved As Integer
         Dim hx_start_pos As Integer
         Dim Ausdruck As String
         Dim Special As String = Nothing
         Dim CharIndex As Integer
         Dim val As Byte
-        Dim hx_pos As Integer
+        Dim ByteAnzahl As Integer
         Dim status As Integer
 
         ' Assigning Rtf moves the caret, so its position is saved here and restored at the end.
@@ -126,7 +126,7 @@ Public Class RichTextBoxAscii
                             ' A slash, "/x" or "/x" plus one digit at the end of the text cannot
                             ' be completed and is marked invalid.
                             If CharIndex >= Text.Length - 1 Then
-                                Property_Changed = True
+                                ZeichenFertig = True
                                 val = 3
                                 status = 0
                             Else
@@ -138,11 +138,11 @@ Public Class RichTextBoxAscii
                             ' gives 128, 8 bits gives 256.
                             If Asc(Text.Chars(CharIndex)) < CInt(2 ^ Databits) Then
                                 val = 0
-                                Property_Changed = True
+                                ZeichenFertig = True
                                 status = 0
                             Else
                                 val = 1
-                                Property_Changed = True
+                                ZeichenFertig = True
                                 status = 0
                             End If
                         End If
@@ -151,7 +151,7 @@ Public Class RichTextBoxAscii
                             Case "x"c, "X"c
                                 If CharIndex >= Text.Length - 1 Then
                                     val = 3
-                                    Property_Changed = True
+                                    ZeichenFertig = True
                                     status = 0
                                 Else
                                     status = 2
@@ -159,22 +159,22 @@ Public Class RichTextBoxAscii
                             Case "/"c
                                 If Asc(Text.Chars(CharIndex)) < CInt(2 ^ Databits) Then
                                     val = 2
-                                    Property_Changed = True
+                                    ZeichenFertig = True
                                     status = 0
                                 Else
                                     val = 3
-                                    Property_Changed = True
+                                    ZeichenFertig = True
                                     status = 0
                                 End If
                             Case Else
                                 val = 3
-                                Property_Changed = True
+                                ZeichenFertig = True
                                 status = 0
                         End Select
                     Case 2
                         If CharIndex >= Text.Length - 1 Then
                             val = 3
-                            Property_Changed = True
+                            ZeichenFertig = True
                             status = 0
                         Else
                             status = 3
@@ -193,10 +193,10 @@ Public Class RichTextBoxAscii
                             val = 3
                         End Try
                         status = 0
-                        Property_Changed = True
+                        ZeichenFertig = True
                 End Select
 
-                If Property_Changed = True Then
+                If ZeichenFertig = True Then
                     Select Case val
                         Case 0
                             Special &= GetColor(Color.Black)
@@ -204,7 +204,7 @@ Public Class RichTextBoxAscii
                             Dim tmp As String = Text.Substring(CharIndex, 1)
                             Special &= EscapeRtf(tmp)
                             myData.Add(CByte(Asc(tmp)))
-                            hx_pos += 1
+                            ByteAnzahl += 1
                         Case 1
                             Special &= GetColor(Color.Red)
                             Special &= GetBold(True)
@@ -216,7 +216,7 @@ Public Class RichTextBoxAscii
                             Special &= Text.Substring(hx_start_pos, 2)
                             ' A doubled slash stands for one byte 47.
                             myData.Add(CByte(Asc("/")))
-                            hx_pos += 1
+                            ByteAnzahl += 1
                         Case 3
                             Special &= GetColor(Color.Red)
                             Special &= GetBold(True)
@@ -231,13 +231,13 @@ Public Class RichTextBoxAscii
                             ' two characters give the byte, e.g. "/x4A" yields 74.
                             Dim temp As Byte = Byte.Parse(Special.Substring(Special.Length - 2, 2), Globalization.NumberStyles.AllowHexSpecifier)
                             myData.Add(temp)
-                            hx_pos += 1
+                            ByteAnzahl += 1
                     End Select
-                    Property_Changed = False
+                    ZeichenFertig = False
                     ' The count is of bytes, not characters, so "/x41" counts as one. The loop
                     ' stops there, and because Rtf is rebuilt only from Special, text past the
                     ' limit is dropped. Zero means no limit.
-                    If myMaxZeichen > 0 AndAlso hx_pos >= myMaxZeichen Then
+                    If myMaxZeichen > 0 AndAlso ByteAnzahl >= myMaxZeichen Then
                         Exit For
                     End If
                 End If
