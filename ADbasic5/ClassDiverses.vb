@@ -351,17 +351,9 @@ Public Class ClassRecentFiles
         ' File1 (the newest) first: the registry may list the values in any order.
         For Each ValueName As String In MyRegKey.GetValueNames.OrderBy(Function(N) Val(N.Substring(4)))
             Dim Name As String = MyRegKey.GetValue(ValueName).ToString
-            Dim temp As String = Name
             ' Ampersands are doubled so they show literally instead of marking an access key, e.g.
             ' "A&B.bas" becomes "A&&B.bas"; Tag keeps the unescaped path.
-            Dim i As Integer = 0
-            Do While i < temp.Length
-                If CStr(temp(i)) = "&" Then
-                    temp = temp.Insert(i, "&")
-                    i += 1
-                End If
-                i += 1
-            Loop
+            Dim temp As String = Name.Replace("&", "&&")
 
             ' The leading "&" with Z Mod 10 gives access keys 1 to 9, and 0 for the tenth entry.
             Dim Wert As New ToolStripMenuItem("&" & (Z Mod 10).ToString & " " & temp)
