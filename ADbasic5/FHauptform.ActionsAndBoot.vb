@@ -242,6 +242,20 @@ Partial Public Class FHauptform
     End Sub
 
     ''' <summary>
+    ''' Loads the driver file from the startup folder and starts it with Start_Process(13), which
+    ''' runs only when Load_Process returns 1. A missing file or a failed load shows a message and
+    ''' returns False.
+    ''' </summary>
+    Private Function TiCoTreiber_Starten(ByVal ProcessFilename As String) As Boolean
+        If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) AndAlso clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
+            clADwinTimer.ADwin.Start_Process(13)
+            Return True
+        End If
+        Fehlermeldung(eFehlermelung.Nicht_Initialisert_fuer_TiCo, "")
+        Return False
+    End Function
+
+    ''' <summary>
     ''' Returns False when the hardware does not match the selected system or the user declines a
     ''' driver reload. Exceptions from the ADwin calls are not caught here; ExAktionen catches them.
     ''' </summary>
@@ -289,14 +303,7 @@ Partial Public Class FHauptform
         ' Status 1 of process 14 is read as "TiCo driver already running". Otherwise the driver
         ' file is loaded from the startup folder and started with Start_Process(13).
         If clADwinTimer.ADwin.Process_Status(14) <> 1 Then
-            ' Start_Process runs only when Load_Process returns 1. A missing file or a failed
-            ' load shows a message and returns False.
-            If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) AndAlso clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
-                clADwinTimer.ADwin.Start_Process(13)
-            Else
-                Fehlermeldung(eFehlermelung.Nicht_Initialisert_fuer_TiCo, "")
-                Return False
-            End If
+            If Not TiCoTreiber_Starten(ProcessFilename) Then Return False
         Else
             Dim TiCo As New ClassTiCo(clADwinTimer.ADwin)
             Dim ProzessTyp As ClassTiCo.eTreibertyp
@@ -317,12 +324,7 @@ Partial Public Class FHauptform
                 ' is reloaded only if the status is no longer 1.
                 System.Threading.Thread.Sleep(100)
                 If clADwinTimer.ADwin.Process_Status(14) <> 1 Then
-                    If FileExists(System.Windows.Forms.Application.StartupPath & ProcessFilename) AndAlso clADwinTimer.ADwin.Load_Process(System.Windows.Forms.Application.StartupPath & ProcessFilename) = 1 Then
-                        clADwinTimer.ADwin.Start_Process(13)
-                    Else
-                        Fehlermeldung(eFehlermelung.Nicht_Initialisert_fuer_TiCo, "")
-                        Return False
-                    End If
+                    If Not TiCoTreiber_Starten(ProcessFilename) Then Return False
                 End If
             End If
         End If
