@@ -166,12 +166,11 @@ Public Class FShowDeclarations
         Next
         ListViews.Clear()
 
-        Do While Me.TC.TabPages.Count > 0
-            Dim Seite As TabPage = Me.TC.TabPages(0)
-            Me.TC.TabPages.Remove(Seite)
-            Seite.Dispose()
-        Loop
+        Dim Seiten As TabPage() = Me.TC.TabPages.Cast(Of TabPage)().ToArray()
         Me.TC.TabPages.Clear()
+        For Each Seite As TabPage In Seiten
+            Seite.Dispose()
+        Next
     End Sub
 
     ''' <summary>
