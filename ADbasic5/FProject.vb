@@ -385,6 +385,14 @@ Public Class FProject
     ''' skipped.
     ''' </summary>
     Public Function IstDieDateiImProjekt(ByVal Datei As String) As Boolean
+        Return IstDieDateiImProjektIndex(Datei) >= 0
+    End Function
+
+    ''' <summary>
+    ''' The index of the entry's row in the Project window, or -1, compared by the entry's stored
+    ''' full path rather than the relative path the row shows.
+    ''' </summary>
+    Public Function IstDieDateiImProjektIndex(ByVal Datei As String) As Integer
         Try
             Datei = IO.Path.GetFullPath(Datei).ToUpper
         Catch ex As Exception
@@ -393,36 +401,11 @@ Public Class FProject
         For Each Eintrag As ClassProjektEintrag In ClassProjektEintrag.ProjektEintraege
             Try
                 If IO.Path.GetFullPath(Path.Combine(Eintrag.Pfad, Eintrag.Dateiname)).ToUpper = Datei Then
-                    Return True
+                    Return Eintrag.LVI.Index
                 End If
             Catch ex As Exception
 
             End Try
-        Next
-        Return False
-    End Function
-
-    Public Function IstDieDateiImProjektIndex(ByVal Datei As String) As Integer
-        Try
-            Datei = IO.Path.GetFullPath(Datei).ToUpper
-        Catch ex As Exception
-
-        End Try
-        For Each myEngtry As ListViewItem In ListView.Items
-            Dim SuchDatei As String = System.IO.Path.Combine( _
-            myEngtry.SubItems(1).Text, myEngtry.Text)
-            Try
-                If myEngtry.SubItems(1).Text.StartsWith(".") Then
-                    SuchDatei = System.IO.Path.Combine(IO.Path.GetDirectoryName(AktuellesProjekt), SuchDatei)
-                End If
-                SuchDatei = IO.Path.GetFullPath(SuchDatei).ToUpper
-            Catch ex As Exception
-
-            End Try
-
-            If Datei = SuchDatei Then
-                Return myEngtry.Index
-            End If
         Next
         Return -1
     End Function
