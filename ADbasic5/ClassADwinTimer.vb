@@ -180,9 +180,9 @@ Public Class ClassADwinTimer
                 Case Else
                     TiCoFehlerzaehler += 1
                     ErgebnisADwinDaten_lesen = eDatenErgebnis.DatenNichtGelesen
-                    ' Only OK and switching the timer on reset the counter, so this takes three failing
-                    ' reads in a row; ADwinError and FalscherTreiber stop the timer at once without
-                    ' touching it.
+                    ' Only OK and switching the timer on reset the counter, so this takes three
+                    ' failing reads in a row; ADwinError and FalscherTreiber stop the timer at once
+                    ' without touching it.
                     If TiCoFehlerzaehler >= 3 Then ErgebnisADwinDaten_lesen = eDatenErgebnis.Fehler
                     Return
             End Select
