@@ -89,6 +89,8 @@ Public Class WindowOptionsTests
     <Fact>
     Public Sub ATabClickMakesItsFileActiveWithItsTitleStatusBarAndToolbar()
         Dim F = Hauptform()
+        ' only this test's tabs are open, so none of them lies in the strip's overflow
+        F.WindowAktionen(Global.ADbasic5.FHauptform.eWindowAction.CloseAll)
         F.ActionFileNew.Execute()
         Dim Erster = Editor(F)
         GetType(Control).GetMethod("OnKeyPress", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Erster.SyntaxEdit, {New KeyPressEventArgs("x"c)})
@@ -124,6 +126,8 @@ Public Class WindowOptionsTests
     <Fact>
     Public Sub WindowListPicksAndTabCloseBoxClosesItsOwnFile()
         Dim F = Hauptform()
+        ' only this test's tabs are open, so none of them lies in the strip's overflow
+        F.WindowAktionen(Global.ADbasic5.FHauptform.eWindowAction.CloseAll)
         Dim Neu As New List(Of Global.ADbasic5.FEditorFenster)
         For i = 1 To 3
             F.ActionFileNew.Execute()
