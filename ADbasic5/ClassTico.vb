@@ -568,8 +568,6 @@ Public Class ClassTiCo
                 For i = 1 To laenge
                     puffer(i) = Br.ReadInt32
                 Next
-                Br.Close()
-                Fs.Close()
             End Using
         Catch ex As Exception
             Return retTyp.Fehler
