@@ -67,6 +67,13 @@ Public Class ParserTests
         parser.Scheme.LexStyles.FindLexStyle("Comments").ForeColor = Color.Red
         parser.LoadStylesFrom(New Global.SoldeVia.AlreVia.SoldeVia())
         Assert.Equal(Color.DimGray, parser.Scheme.LexStyles.FindLexStyle("Comments").ForeColor)
+
+        ' the running flags of the processes, German and English; the TiCo table has those of processes 1 to 4
+        For Each Wort In {"prozess16_running", "process1_running"}
+            Assert.Equal("Reserved Keywords", parser.Scheme.LexStyles(parser.LexLine(0, Wort)(0).Style).Name)
+        Next
+        parser.ParseTico = True
+        Assert.Equal("Reserved Keywords", parser.Scheme.LexStyles(parser.LexLine(0, "process4_running")(0).Style).Name)
     End Sub
 
     <Fact>
