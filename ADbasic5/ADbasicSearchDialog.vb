@@ -373,7 +373,7 @@ Public Class ADbasicSearchDialog
             ' Nothing, or until r becomes True.
             Do While (NextSyntaxEdit IsNot firstSyntaxEdit) And Not r
                 RaiseEvent GetNextSyntaxEdit(Me, NextSyntaxEdit, mySearch, eSearchTarget.AllOpenFiles)
-                If NextSyntaxEdit Is Nothing Then Exit Do
+                If NextSyntaxEdit Is Nothing OrElse NextSyntaxEdit Is firstSyntaxEdit Then Exit Do
 
                 SyntaxEditWechsel(NextSyntaxEdit)
                 RaiseEvent FoundText(Me, mySearch)

@@ -92,6 +92,24 @@ Public Class EditorJobTests
         Assert.DoesNotContain("Alpha", SE.Text)
         ' Replace replaced the first; Replace All the other three
         Assert.StartsWith("3 ", Meldung)
+        ' in all open files each once, the one it starts in too, though the replacement holds the searched text
+        Dim Erster = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster)
+        F.ActionFileNew.Execute()
+        Dim Zweiter = CType(F.ActiveMdiChild, Global.ADbasic5.FEditorFenster)
+        Zweiter.SyntaxEdit.Text = "Gamma7"
+        SE.Text = "Gamma7"
+        F.ActionReplace.Execute()
+        D.rbSearchAllOpen.Checked = True
+        D.cbFindWhat.Text = "Gamma7"
+        D.cbReplaceWith.Text = "Gamma7x"
+        Meldung = IdeStartTests.MitDialogen(Sub() D.btReplaceAll.PerformClick()).Single()
+        D.rbSearchCurrent.Checked = True
+        D.Close()
+        Erster.DateiInfo.Geaendert = False
+        Zweiter.DateiInfo.Geaendert = False
+        Assert.Equal("Gamma7x", Zweiter.SyntaxEdit.Text)
+        Assert.Equal("Gamma7x", SE.Text)
+        Assert.StartsWith("2 ", Meldung)
     End Sub
 
     <Fact>
