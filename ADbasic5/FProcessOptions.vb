@@ -140,11 +140,12 @@ Public Class FProcessOptions
         If DateiInfo.DateiTyp = ClassDateiInfo.eDateityp.INC Then Exit Sub 'Inkludedateien brauchen keine Compileroptions
         DateiInfo_Nach_Form()
 
-        If Me.ShowDialog(FHauptform.oberstes_Fenster) = Windows.Forms.DialogResult.OK Then
-            ' The Boolean result is not checked. If a parse throws partway, every field assigned
-            ' before it keeps its new value.
-            Form_Nach_DateiInfo()
-        End If
+        ' A value that does not parse shows the dialog again with the entered text, until it
+        ' parses or the dialog is cancelled. Every field assigned before the failed parse keeps
+        ' its new value.
+        Do While Me.ShowDialog(FHauptform.oberstes_Fenster) = Windows.Forms.DialogResult.OK
+            If Form_Nach_DateiInfo() Then Exit Do
+        Loop
 
         ' The status bar is refreshed after both OK and Cancel.
         DateiInfo.StatusBar_Aktualisieren()

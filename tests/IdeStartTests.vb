@@ -17,18 +17,22 @@ Public Class IdeStartTests
     End Function
 
     ''' <summary>
-    ''' Runs Aktion while a timer hands each modal dialog it shows, once and the topmost first, to Antwort, which
-    ''' answers it as a user would: with the result it returns, or with None when Antwort filled or closed it itself.
+    ''' Runs Aktion while a timer hands each modal dialog it shows, once each time it is shown and the topmost first, to
+    ''' Antwort, which answers it as a user would: with the result it returns, or with None when Antwort filled or closed
+    ''' it itself.
     ''' Without Antwort each dialog is cancelled. Returns what the dialogs said: a message box's text, else its type
     ''' name and the texts of its controls.
     ''' </summary>
     Friend Shared Function MitDialogen(ByVal Aktion As Action, Optional ByVal Antwort As Func(Of Form, DialogResult) = Nothing) As List(Of String)
-        Dim Gesehen As New List(Of String), Erledigt As New HashSet(Of Form)
+        Dim Gesehen As New List(Of String), Erledigt As New HashSet(Of Form), Alle As New HashSet(Of Form)
+        ' a dialog hidden and shown again between two ticks is handed on again
+        Dim Verborgen As EventHandler = Sub(s, e) If Not CType(s, Form).Visible Then Erledigt.Remove(CType(s, Form))
         Dim T As New Timer With {.Interval = 200}
         AddHandler T.Tick, Sub()
                                Dim D = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(x) x.Modal AndAlso x.Visible AndAlso Not Erledigt.Contains(x))
                                If D Is Nothing Then Return
                                Erledigt.Add(D)
+                               If Alle.Add(D) Then AddHandler D.VisibleChanged, Verborgen
                                Gesehen.Add(If(Meldungstext(D), D.GetType().Name & ": " & String.Join(" ", Texte(D))))
                                Dim R = If(Antwort Is Nothing, DialogResult.Cancel, Antwort(D))
                                If R <> DialogResult.None Then D.DialogResult = R
@@ -38,6 +42,7 @@ Public Class IdeStartTests
             Aktion()
         Finally
             T.Stop()
+            For Each D In Alle : RemoveHandler D.VisibleChanged, Verborgen : Next
         End Try
         Return Gesehen
     End Function

@@ -28,9 +28,21 @@ Public Class OptionsSettingsTests
         Assert.Equal("2000", E.TSLInitialDelay.Text)
         Assert.Equal("Low", E.TSLPrioritaet.Text)
         Assert.Equal("Off", E.TSLOptimize.Text)
+        ' an address that is no number: OK shows the dialog again with the text kept, until it is mended
+        Dim Adressen As New List(Of String)
+        IdeStartTests.MitDialogen(Sub() F.OptionsAktionen(Global.ADbasic5.FHauptform.eOptionsAction.Process),
+                  Function(d)
+                      Adressen.Add(PO.TBSource.Text)
+                      PO.RBEventSourceExternal.Checked = True
+                      PO.TBSource.Text = If(Adressen.Count = 1, "zz", "10H")
+                      PO.BOK.PerformClick()
+                      Return DialogResult.None
+                  End Function)
         Dim Text = Header(E, Global.ADbasic5.ClassDateiInfo.eDateityp.BAS)
         Assert.Matches("Process_Number += 3", Text)
         Assert.Matches("Initial_Processdelay += 2000", Text)
+        Assert.Equal({"100H", "zz"}, Adressen)
+        Assert.Equal("External", E.TSLEvent.Text)
     End Sub
 
     <Fact>
