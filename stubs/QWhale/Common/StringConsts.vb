@@ -1,7 +1,10 @@
 ' Stand-in for the editor component: shared captions, error reporting, string helpers, border style.
 Namespace QWhale.Common
 
-    ''' <summary>Captions of the search dialog. Localize switches them between English and German.</summary>
+    ''' <summary>
+    ''' Captions of the search dialog. Localize switches them between English and German. A regular
+    ''' expression menu item's caption begins with its token and a space, which the dialog inserts.
+    ''' </summary>
     Public Class StringConsts
         Public Shared Property DlgSearchCaption As String
         Public Shared Property DlgReplaceCaption As String
@@ -70,18 +73,18 @@ Namespace QWhale.Common
             MarkAllCaption = If(de, "Alle &markieren", "&Mark All")
             CloseCaption = If(de, "Schließen", "Close")
             HelpCaption = If(de, "&Hilfe", "&Help")
-            SingleCharCaption = If(de, "Ein beliebiges Zeichen", "Any single character")
-            ZeroOrMoreCaption = If(de, "Null oder mehr", "Zero or more")
-            OneOrMoreCaption = If(de, "Eins oder mehr", "One or more")
-            BeginLineCaption = If(de, "Zeilenanfang", "Beginning of line")
-            EndLineCaption = If(de, "Zeilenende", "End of line")
-            LineBreakCaption = If(de, "Zeilenumbruch", "Line break")
-            OneCharInSetCaption = If(de, "Ein Zeichen aus der Menge", "Any one character in the set")
-            OneCharNotInSetCaption = If(de, "Ein Zeichen nicht aus der Menge", "Any one character not in the set")
-            OrCaption = If(de, "Oder", "Or")
-            EscapeCaption = If(de, "Escape-Zeichen", "Escape")
-            TagCaption = If(de, "Ausdruck markieren", "Tag expression")
-            FindWhatTextCaption = If(de, "Suchtext", "Find what text")
+            SingleCharCaption = If(de, ". Ein beliebiges Zeichen", ". Any single character")
+            ZeroOrMoreCaption = If(de, "* Null oder mehr", "* Zero or more")
+            OneOrMoreCaption = If(de, "+ Eins oder mehr", "+ One or more")
+            BeginLineCaption = If(de, "^ Zeilenanfang", "^ Beginning of line")
+            EndLineCaption = If(de, "$ Zeilenende", "$ End of line")
+            LineBreakCaption = If(de, "\n Zeilenumbruch", "\n Line break")
+            OneCharInSetCaption = If(de, "[] Ein Zeichen aus der Menge", "[] Any one character in the set")
+            OneCharNotInSetCaption = If(de, "[^] Ein Zeichen nicht aus der Menge", "[^] Any one character not in the set")
+            OrCaption = If(de, "| Oder", "| Or")
+            EscapeCaption = If(de, "\ Escape-Zeichen", "\ Escape")
+            TagCaption = If(de, "() Ausdruck markieren", "() Tag expression")
+            FindWhatTextCaption = If(de, "$0 Suchtext", "$0 Find what text")
             TagExpressionCaption = If(de, "Markierter Ausdruck", "Tagged expression")
             OccurencesReplaced = If(de, "{0} Vorkommen ersetzt.", "{0} occurrence(s) replaced.")
             StringNotFound = If(de, "Der Text ""{0}"" wurde nicht gefunden.", "The text ""{0}"" was not found.")
