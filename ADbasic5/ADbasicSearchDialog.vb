@@ -451,12 +451,15 @@ Public Class ADbasicSearchDialog
         ' Inserts the token before the first space of the item's text, such as "[^]" from "[^] Any
         ' one character not in the set". Text without a space is inserted whole. It replaces the
         ' range saved from the combo box's last click or key-up, because the combo box loses its
-        ' selection when the menu opens.
+        ' selection when the menu opens. The saved range then becomes the caret after the token,
+        ' so a further token follows it.
         Dim s As String = CType(sender, MenuItem).Text.Trim()
         Dim i As Integer = s.IndexOf(" "c)
         If i > 0 Then s = s.Substring(0, i)
         cbFindWhat.Text = cbFindWhat.Text.Remove(SelFindWhat.Start, SelFindWhat.Laenge)
         cbFindWhat.Text = cbFindWhat.Text.Insert(SelFindWhat.Start, s)
+        SelFindWhat.Start += s.Length
+        SelFindWhat.Laenge = 0
     End Sub
     '
     '' Private
@@ -526,6 +529,8 @@ Public Class ADbasicSearchDialog
         If i > 0 Then s = s.Substring(0, i)
         cbReplaceWith.Text = cbReplaceWith.Text.Remove(SelReplaceWith.Start, SelReplaceWith.Laenge)
         cbReplaceWith.Text = cbReplaceWith.Text.Insert(SelReplaceWith.Start, s)
+        SelReplaceWith.Start += s.Length
+        SelReplaceWith.Laenge = 0
     End Sub
 
     '' Constructors

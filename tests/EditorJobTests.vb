@@ -51,6 +51,19 @@ Public Class EditorJobTests
         Assert.Single(Dialoge)
         ' history kept, most recent first
         Assert.Equal("(\w) = (\d)", D.cbFindWhat.Items(0))
+        ' tokens from the two popups, two in a row over a selection: the second follows the first
+        For Each Box In {D.cbFindWhat, D.cbReplaceWith}
+            Box.Text = "abcdef"
+            Box.Select(2, 4)
+            GetType(Control).GetMethod("OnKeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Box, {New KeyEventArgs(Keys.ShiftKey)})
+        Next
+        D.miBeginLine.PerformClick()
+        D.miEndLine.PerformClick()
+        Dim Ersetzen = CType(GetType(Global.ADbasic5.ADbasicSearchDialog).GetProperty("cmReplace", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(D), ContextMenu)
+        Ersetzen.MenuItems(1).PerformClick()
+        Ersetzen.MenuItems(2).PerformClick()
+        Assert.Equal("ab^$", D.cbFindWhat.Text)
+        Assert.Equal("ab$1$2", D.cbReplaceWith.Text)
         D.chbUseRegularExpressions.Checked = False
         D.IsReplace = False
         D.cbFindWhat.Text = "="
