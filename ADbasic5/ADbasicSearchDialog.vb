@@ -371,7 +371,7 @@ Public Class ADbasicSearchDialog
             firstSyntaxEdit = mySearch
             ' Visits each open editor once, until the host hands back the starting editor or
             ' Nothing, or until r becomes True.
-            Do While (NextSyntaxEdit IsNot firstSyntaxEdit) And Not r
+            Do While Not r
                 RaiseEvent GetNextSyntaxEdit(Me, NextSyntaxEdit, mySearch, eSearchTarget.AllOpenFiles)
                 If NextSyntaxEdit Is Nothing OrElse NextSyntaxEdit Is firstSyntaxEdit Then Exit Do
 
